@@ -1,0 +1,652 @@
+#pragma warning disable 1591
+
+namespace WelnoVik.ServiceADR {
+    using System.Diagnostics;
+    using System.Xml.Serialization;
+    
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class ContratComplementaireEnGU_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private string identifiantdeOrganismecomplementaireGUField;
+        
+        private string codeGarantiesEffectivesField;
+        
+        private string codeIndicateurdetraitementenGUField;
+        
+        private string typedeServiceAssocieContratenGUField;
+        
+        private string identifiantdeOrganismeComplementaireField;
+        
+        private string codeAiguillageSTSenGUField;
+        
+        private PeriodesDeDroitsEnGU_SE_INFO_ADR periodesDeDroitsEnGUField;
+        
+        private GarantiesComplementairesEnGU_SE_INFO_ADR garantiesComplementairesEnGUField;
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public string IdentifiantdeOrganismecomplementaireGU {
+            get {
+                return this.identifiantdeOrganismecomplementaireGUField;
+            }
+            set {
+                this.identifiantdeOrganismecomplementaireGUField = value;
+                this.RaisePropertyChanged("IdentifiantdeOrganismecomplementaireGU");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=1)]
+        public string CodeGarantiesEffectives {
+            get {
+                return this.codeGarantiesEffectivesField;
+            }
+            set {
+                this.codeGarantiesEffectivesField = value;
+                this.RaisePropertyChanged("CodeGarantiesEffectives");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=2)]
+        public string CodeIndicateurdetraitementenGU {
+            get {
+                return this.codeIndicateurdetraitementenGUField;
+            }
+            set {
+                this.codeIndicateurdetraitementenGUField = value;
+                this.RaisePropertyChanged("CodeIndicateurdetraitementenGU");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=3)]
+        public string TypedeServiceAssocieContratenGU {
+            get {
+                return this.typedeServiceAssocieContratenGUField;
+            }
+            set {
+                this.typedeServiceAssocieContratenGUField = value;
+                this.RaisePropertyChanged("TypedeServiceAssocieContratenGU");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=4)]
+        public string IdentifiantdeOrganismeComplementaire {
+            get {
+                return this.identifiantdeOrganismeComplementaireField;
+            }
+            set {
+                this.identifiantdeOrganismeComplementaireField = value;
+                this.RaisePropertyChanged("IdentifiantdeOrganismeComplementaire");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=5)]
+        public string CodeAiguillageSTSenGU {
+            get {
+                return this.codeAiguillageSTSenGUField;
+            }
+            set {
+                this.codeAiguillageSTSenGUField = value;
+                this.RaisePropertyChanged("CodeAiguillageSTSenGU");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=6)]
+        public PeriodesDeDroitsEnGU_SE_INFO_ADR PeriodesDeDroitsEnGU {
+            get {
+                return this.periodesDeDroitsEnGUField;
+            }
+            set {
+                this.periodesDeDroitsEnGUField = value;
+                this.RaisePropertyChanged("PeriodesDeDroitsEnGU");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=7)]
+        public GarantiesComplementairesEnGU_SE_INFO_ADR GarantiesComplementairesEnGU {
+            get {
+                return this.garantiesComplementairesEnGUField;
+            }
+            set {
+                this.garantiesComplementairesEnGUField = value;
+                this.RaisePropertyChanged("GarantiesComplementairesEnGU");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class OrganismeComplementaire_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private string codeModedeGestionComplementaireField;
+        
+        private string codeSupportComplementaireField;
+        
+        private ContratComplementaireEnGU_SE_INFO_ADR contratComplementaireEnGUField;
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public string CodeModedeGestionComplementaire {
+            get {
+                return this.codeModedeGestionComplementaireField;
+            }
+            set {
+                this.codeModedeGestionComplementaireField = value;
+                this.RaisePropertyChanged("CodeModedeGestionComplementaire");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=1)]
+        public string CodeSupportComplementaire {
+            get {
+                return this.codeSupportComplementaireField;
+            }
+            set {
+                this.codeSupportComplementaireField = value;
+                this.RaisePropertyChanged("CodeSupportComplementaire");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=2)]
+        public ContratComplementaireEnGU_SE_INFO_ADR ContratComplementaireEnGU {
+            get {
+                return this.contratComplementaireEnGUField;
+            }
+            set {
+                this.contratComplementaireEnGUField = value;
+                this.RaisePropertyChanged("ContratComplementaireEnGU");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class AccidentDeTravailDeclare_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private string identifiantATField;
+        
+        private string codegestionAssuranceATdeclareField;
+        
+        private OrganismeAMO_SE_INFO_ADR organismeAMOField;
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public string IdentifiantAT {
+            get {
+                return this.identifiantATField;
+            }
+            set {
+                this.identifiantATField = value;
+                this.RaisePropertyChanged("IdentifiantAT");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=1)]
+        public string CodegestionAssuranceATdeclare {
+            get {
+                return this.codegestionAssuranceATdeclareField;
+            }
+            set {
+                this.codegestionAssuranceATdeclareField = value;
+                this.RaisePropertyChanged("CodegestionAssuranceATdeclare");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=2)]
+        public OrganismeAMO_SE_INFO_ADR OrganismeAMO {
+            get {
+                return this.organismeAMOField;
+            }
+            set {
+                this.organismeAMOField = value;
+                this.RaisePropertyChanged("OrganismeAMO");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class OrganismeAMO_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private string codeRegimeField;
+        
+        private string codeCaisseGestionnaireField;
+        
+        private string codeCentreGestionnaireField;
+        
+        private string codePresentationSupportAMOField;
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public string CodeRegime {
+            get {
+                return this.codeRegimeField;
+            }
+            set {
+                this.codeRegimeField = value;
+                this.RaisePropertyChanged("CodeRegime");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=1)]
+        public string CodeCaisseGestionnaire {
+            get {
+                return this.codeCaisseGestionnaireField;
+            }
+            set {
+                this.codeCaisseGestionnaireField = value;
+                this.RaisePropertyChanged("CodeCaisseGestionnaire");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=2)]
+        public string CodeCentreGestionnaire {
+            get {
+                return this.codeCentreGestionnaireField;
+            }
+            set {
+                this.codeCentreGestionnaireField = value;
+                this.RaisePropertyChanged("CodeCentreGestionnaire");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=3)]
+        public string CodePresentationSupportAMO {
+            get {
+                return this.codePresentationSupportAMOField;
+            }
+            set {
+                this.codePresentationSupportAMOField = value;
+                this.RaisePropertyChanged("CodePresentationSupportAMO");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class PeriodesDeDroitsCouverture_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private string codeALDField;
+        
+        private string codeSituationField;
+        
+        private System.DateTime datedeDebutdeCouvertureField;
+        
+        private bool datedeDebutdeCouvertureFieldSpecified;
+        
+        private System.DateTime datedeFindeCouvertureField;
+        
+        private bool datedeFindeCouvertureFieldSpecified;
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public string CodeALD {
+            get {
+                return this.codeALDField;
+            }
+            set {
+                this.codeALDField = value;
+                this.RaisePropertyChanged("CodeALD");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=1)]
+        public string CodeSituation {
+            get {
+                return this.codeSituationField;
+            }
+            set {
+                this.codeSituationField = value;
+                this.RaisePropertyChanged("CodeSituation");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=2)]
+        public System.DateTime DatedeDebutdeCouverture {
+            get {
+                return this.datedeDebutdeCouvertureField;
+            }
+            set {
+                this.datedeDebutdeCouvertureField = value;
+                this.RaisePropertyChanged("DatedeDebutdeCouverture");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedeDebutdeCouvertureSpecified {
+            get {
+                return this.datedeDebutdeCouvertureFieldSpecified;
+            }
+            set {
+                this.datedeDebutdeCouvertureFieldSpecified = value;
+                this.RaisePropertyChanged("DatedeDebutdeCouvertureSpecified");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=3)]
+        public System.DateTime DatedeFindeCouverture {
+            get {
+                return this.datedeFindeCouvertureField;
+            }
+            set {
+                this.datedeFindeCouvertureField = value;
+                this.RaisePropertyChanged("DatedeFindeCouverture");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedeFindeCouvertureSpecified {
+            get {
+                return this.datedeFindeCouvertureFieldSpecified;
+            }
+            set {
+                this.datedeFindeCouvertureFieldSpecified = value;
+                this.RaisePropertyChanged("DatedeFindeCouvertureSpecified");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class PeriodesDroitsAMO_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private System.DateTime datedeDebutdeDroitsAMOField;
+        
+        private bool datedeDebutdeDroitsAMOFieldSpecified;
+        
+        private System.DateTime datedeFindeDroitsAMOField;
+        
+        private bool datedeFindeDroitsAMOFieldSpecified;
+
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=0)]
+        public System.DateTime DatedeDebutdeDroitsAMO {
+            get {
+                return this.datedeDebutdeDroitsAMOField;
+            }
+            set {
+                this.datedeDebutdeDroitsAMOField = value;
+                this.RaisePropertyChanged("DatedeDebutdeDroitsAMO");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedeDebutdeDroitsAMOSpecified {
+            get {
+                return this.datedeDebutdeDroitsAMOFieldSpecified;
+            }
+            set {
+                this.datedeDebutdeDroitsAMOFieldSpecified = value;
+                this.RaisePropertyChanged("DatedeDebutdeDroitsAMOSpecified");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=1)]
+        public System.DateTime DatedeFindeDroitsAMO {
+            get {
+                return this.datedeFindeDroitsAMOField;
+            }
+            set {
+                this.datedeFindeDroitsAMOField = value;
+                this.RaisePropertyChanged("DatedeFindeDroitsAMO");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedeFindeDroitsAMOSpecified {
+            get {
+                return this.datedeFindeDroitsAMOFieldSpecified;
+            }
+            set {
+                this.datedeFindeDroitsAMOFieldSpecified = value;
+                this.RaisePropertyChanged("DatedeFindeDroitsAMOSpecified");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class SituationParticuliere_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private string codeSituationParticuliereField;
+        
+        private System.DateTime datedeDebutdelaSituationParticuliereField;
+        
+        private bool datedeDebutdelaSituationParticuliereFieldSpecified;
+        
+        private System.DateTime datedeFindelaSituationParticuliereField;
+        
+        private bool datedeFindelaSituationParticuliereFieldSpecified;
+        
+        private string codeSupportSituationParticuliereField;
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public string CodeSituationParticuliere {
+            get {
+                return this.codeSituationParticuliereField;
+            }
+            set {
+                this.codeSituationParticuliereField = value;
+                this.RaisePropertyChanged("CodeSituationParticuliere");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=1)]
+        public System.DateTime DatedeDebutdelaSituationParticuliere {
+            get {
+                return this.datedeDebutdelaSituationParticuliereField;
+            }
+            set {
+                this.datedeDebutdelaSituationParticuliereField = value;
+                this.RaisePropertyChanged("DatedeDebutdelaSituationParticuliere");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedeDebutdelaSituationParticuliereSpecified {
+            get {
+                return this.datedeDebutdelaSituationParticuliereFieldSpecified;
+            }
+            set {
+                this.datedeDebutdelaSituationParticuliereFieldSpecified = value;
+                this.RaisePropertyChanged("DatedeDebutdelaSituationParticuliereSpecified");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=2)]
+        public System.DateTime DatedeFindelaSituationParticuliere {
+            get {
+                return this.datedeFindelaSituationParticuliereField;
+            }
+            set {
+                this.datedeFindelaSituationParticuliereField = value;
+                this.RaisePropertyChanged("DatedeFindelaSituationParticuliere");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedeFindelaSituationParticuliereSpecified {
+            get {
+                return this.datedeFindelaSituationParticuliereFieldSpecified;
+            }
+            set {
+                this.datedeFindelaSituationParticuliereFieldSpecified = value;
+                this.RaisePropertyChanged("DatedeFindelaSituationParticuliereSpecified");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Order=3)]
+        public string CodeSupportSituationParticuliere {
+            get {
+                return this.codeSupportSituationParticuliereField;
+            }
+            set {
+                this.codeSupportSituationParticuliereField = value;
+                this.RaisePropertyChanged("CodeSupportSituationParticuliere");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="urn:ir:se_info_adr")]
+    public class ServiceAMOFamille_SE_INFO_ADR : object, System.ComponentModel.INotifyPropertyChanged {
+        
+        private string codeServiceAMOfamilleField;
+        
+        private System.DateTime datedeDebutdeServiceAMOfamilleField;
+        
+        private bool datedeDebutdeServiceAMOfamilleFieldSpecified;
+        
+        private System.DateTime datedefindeServiceAMOfamilleField;
+        
+        private bool datedefindeServiceAMOfamilleFieldSpecified;
+
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public string CodeServiceAMOfamille {
+            get {
+                return this.codeServiceAMOfamilleField;
+            }
+            set {
+                this.codeServiceAMOfamilleField = value;
+                this.RaisePropertyChanged("CodeServiceAMOfamille");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=1)]
+        public System.DateTime DatedeDebutdeServiceAMOfamille {
+            get {
+                return this.datedeDebutdeServiceAMOfamilleField;
+            }
+            set {
+                this.datedeDebutdeServiceAMOfamilleField = value;
+                this.RaisePropertyChanged("DatedeDebutdeServiceAMOfamille");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedeDebutdeServiceAMOfamilleSpecified {
+            get {
+                return this.datedeDebutdeServiceAMOfamilleFieldSpecified;
+            }
+            set {
+                this.datedeDebutdeServiceAMOfamilleFieldSpecified = value;
+                this.RaisePropertyChanged("DatedeDebutdeServiceAMOfamilleSpecified");
+            }
+        }
+
+        [System.Xml.Serialization.XmlElementAttribute(DataType="date", Order=2)]
+        public System.DateTime DatedefindeServiceAMOfamille {
+            get {
+                return this.datedefindeServiceAMOfamilleField;
+            }
+            set {
+                this.datedefindeServiceAMOfamilleField = value;
+                this.RaisePropertyChanged("DatedefindeServiceAMOfamille");
+            }
+        }
+        
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool DatedefindeServiceAMOfamilleSpecified {
+            get {
+                return this.datedefindeServiceAMOfamilleFieldSpecified;
+            }
+            set {
+                this.datedefindeServiceAMOfamilleFieldSpecified = value;
+                this.RaisePropertyChanged("DatedefindeServiceAMOfamilleSpecified");
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+}
+
+#pragma warning restore 1591
