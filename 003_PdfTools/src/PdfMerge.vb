@@ -106,6 +106,32 @@ Public Class PdfMerge
 
     Public Function ParsePdfText(ByVal sourcePDF As String, Optional ByVal fromPageNum As Integer = 0, Optional ByVal toPageNum As Integer = 0) As String
         Dim sb As New StringBuilder()
+        Dim reader As New PdfReader(sourcePDF)
+        ' 0 means from the first page / up to the last page.
+        If fromPageNum = 0 Then fromPageNum = 1
+        If toPageNum = 0 Then toPageNum = reader.NumberOfPages
+        For page As Integer = fromPageNum To toPageNum
+            Dim parser As New PdfContentParser(New PrTokeniser(reader.GetPageContent(page)))
+            Dim operands As New List(Of PdfObject)
+            ' Each Parse returns the operands of one operator, the operator last.
+            While parser.Parse(operands).Count > 0
+                Select Case operands(operands.Count - 1).ToString()
+                    Case "Tj"
+                        sb.Append(DirectCast(operands(0), PdfString).ToUnicodeString())
+                    Case "TJ"
+                        For Each element As PdfObject In DirectCast(operands(0), PdfArray).ArrayList
+                            If TypeOf element Is PdfString Then sb.Append(DirectCast(element, PdfString).ToUnicodeString())
+                        Next
+                    Case "'"
+                        sb.AppendLine().Append(DirectCast(operands(0), PdfString).ToUnicodeString())
+                    Case """"
+                        sb.AppendLine().Append(DirectCast(operands(2), PdfString).ToUnicodeString())
+                    Case "ET"
+                        sb.AppendLine()
+                End Select
+            End While
+        Next
+        reader.Close()
         Return sb.ToString()
     End Function
 
