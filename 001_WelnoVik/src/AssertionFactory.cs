@@ -110,7 +110,7 @@ namespace WelnoVik
                     // makes atrs[1] throw IndexOutOfRangeException.
                     if (String.IsNullOrEmpty(adrinfos))
                         rc = MICA.AssertionSigneeCPS(ressourceCPS, codePorteur, null,
-                            ref assertion, ref tailleAssertion, ref numSerieCPS);
+                            out assertion, out tailleAssertion, ref numSerieCPS);
                     else
                     {
                         List<T_Attribute> attrs = new List<T_Attribute>();
@@ -124,7 +124,7 @@ namespace WelnoVik
                         else
                             attrs.Add(new T_Attribute("codeSpecialite", atrs[1]));
                         rc = MICA.AssertionSigneeCPS(ressourceCPS, codePorteur, attrs,
-                            ref assertion, ref tailleAssertion, ref numSerieCPS);
+                            out assertion, out tailleAssertion, ref numSerieCPS);
                     }
                     Console.WriteLine("Assertion PS, rc={0:X4}, longueur={1}, assertion= {2}",
                                     rc, tailleAssertion, assertion);
@@ -176,7 +176,7 @@ namespace WelnoVik
                 // detected after the call.
                 string ancienNumSerieVitale = numSerieVitale;
                 UInt16 rc = MICA.AssertionVitale(ressourceVitale, ressourceCPS, (string)null, (List<T_Attribute>)null,
-                      ref assertion, ref tailleAssertion, ref numSerieVitale);
+                      out assertion, out tailleAssertion, ref numSerieVitale);
                 Console.WriteLine("Assertion Vitale, rc={0:X4}, longueur={1}, assertion= {2}",
                     rc, tailleAssertion, assertion);
                 if (rc != 0)

@@ -65,7 +65,7 @@ namespace WelnoVik
             {
                 // The serializer is built for type_erreur but given a FaultException, which
                 // throws; the catch then appends faultException.ToString() instead.
-                System.Xml.Serialization.XmlSerializer serializer = new System.Xml.Serialization.XmlSerializer(typeof(type_erreur));
+                System.Xml.Serialization.XmlSerializer serializer = new System.Xml.Serialization.XmlSerializer(typeof(ServiceAAT.type_erreur));
 	            using (StringWriter stringwriter = new StringWriter(sb))
 	            {
 		            serializer.Serialize(stringwriter, faultException);

@@ -148,7 +148,7 @@ namespace WelnoVik
             Assembly_MICA.MICA.Init();
 
             Assembly_MICA.Etat_Carte EtatCarteCPS = new Assembly_MICA.Etat_Carte();
-            Assembly_MICA.MICA.ControlePresenceCarteCPS("CPS", ref numseriecps, ref EtatCarteCPS);
+            Assembly_MICA.MICA.ControlePresenceCarteCPS("CPS", ref numseriecps, out EtatCarteCPS);
 
             MICA.Terminer();
 
@@ -165,7 +165,7 @@ namespace WelnoVik
             Assembly_MICA.MICA.Init();
 
             Assembly_MICA.Etat_Carte EtatCarteVitale = new Assembly_MICA.Etat_Carte();
-            Assembly_MICA.MICA.ControlePresenceCarteVitale("Log_SV", ref numserie, ref EtatCarteVitale);
+            Assembly_MICA.MICA.ControlePresenceCarteVitale("Log_SV", ref numserie, out EtatCarteVitale);
 
             MICA.Terminer();
 
@@ -192,18 +192,18 @@ namespace WelnoVik
             SecurityHeaderType secuheadertype = new SecurityHeaderType();
             ADRServicePortTypeClient proxyobject = new ADRServicePortTypeClient();
             // The reader list must be set before CpsList and VitaleList are read.
-            AssertionFactory.LecteursGalss = new string[] { "Log_SV" };
-            List<Cps> lstdprs = AssertionFactory.CpsList;
-            AssertionFactory asserfactory=null;
+            TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new string[] { "Log_SV" };
+            List<Cps> lstdprs = TLSi_AssertionLibrary.AssertionFactory.CpsList;
+            TLSi_AssertionLibrary.AssertionFactory asserfactory=null;
             if (!String.IsNullOrEmpty(NumSerieVitaleInitialeBrute))
             {
-                List<CarteVitale> lstvitale = AssertionFactory.VitaleList;
-                asserfactory = new AssertionFactory(lstdprs[0], lstvitale[0], RazCodePorteurCPS, adrinfo);
+                List<CarteVitale> lstvitale = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
+                asserfactory = new TLSi_AssertionLibrary.AssertionFactory(lstdprs[0], lstvitale[0], RazCodePorteurCPS, adrinfo);
                 asserfactory.avecSignatureVitale = true;
             }
             else
             {
-                asserfactory = new AssertionFactory(lstdprs[0], null, RazCodePorteurCPS, adrinfo);
+                asserfactory = new TLSi_AssertionLibrary.AssertionFactory(lstdprs[0], null, RazCodePorteurCPS, adrinfo);
                 asserfactory.avecSignatureVitale = false;
             }
 

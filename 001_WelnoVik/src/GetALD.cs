@@ -104,13 +104,13 @@ namespace WelnoVik
             // when the message is sent.
             ServiceALD.AssertionType[] lstassertions = new ServiceALD.AssertionType[1];
             AffectionLongueDureeServiceClient proxyobject = new AffectionLongueDureeServiceClient();
-            AssertionFactory.LecteursGalss = new string[] { "Log_SV" };
-            List<Cps> lstdprs = AssertionFactory.CpsList;
-            List<CarteVitale> lstvitale = AssertionFactory.VitaleList;
-            AssertionFactory asserfactory=null;
+            TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new string[] { "Log_SV" };
+            List<Cps> lstdprs = TLSi_AssertionLibrary.AssertionFactory.CpsList;
+            List<CarteVitale> lstvitale = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
+            TLSi_AssertionLibrary.AssertionFactory asserfactory=null;
             // The first patient card is always used, so at least one must be present. An empty
             // list throws here, outside the try block.
-            asserfactory = new AssertionFactory(lstdprs[0], lstvitale[0], RazCodePorteurCPS, "");
+            asserfactory = new TLSi_AssertionLibrary.AssertionFactory(lstdprs[0], lstvitale[0], RazCodePorteurCPS, "");
             asserfactory.avecSignatureVitale = true;
 
             try

@@ -5,7 +5,7 @@ namespace WelnoVik
     /// <summary>
     /// Exception générée sur les fonctions de la DLL MICA.
     /// </summary>
-    class MicaException : Exception
+    public class MicaException : Exception
     {
         private string erreur;
 

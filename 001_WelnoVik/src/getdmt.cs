@@ -171,15 +171,15 @@ namespace WelnoVik
 	        var securityheader = new SecurityHeaderType();
 	        var dmt = new DMTServiceClient();
 
-	        AssertionFactory.LecteursGalss = new[] {"Log_SV"};
+	        TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new[] {"Log_SV"};
 	        // CPSList[0] needs at least one CPS card. An empty list throws inside the outer try,
 	        // which turns it into "NOK;EX4;…".
-	        var CPSList = AssertionFactory.CpsList;
-	        AssertionFactory factory;
+	        var CPSList = TLSi_AssertionLibrary.AssertionFactory.CpsList;
+	        TLSi_AssertionLibrary.AssertionFactory factory;
 	        if (!novitale) {
-	            var VitaleList = AssertionFactory.VitaleList;
+	            var VitaleList = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
 
-	            factory = new AssertionFactory(
+	            factory = new TLSi_AssertionLibrary.AssertionFactory(
 	                CPSList[0],
 	                VitaleList[0],
 	                RazCodePorteurCPS
@@ -188,7 +188,7 @@ namespace WelnoVik
 	            factory.avecSignatureVitale = true;
 	        }
 	        else {
-	            factory = new AssertionFactory(
+	            factory = new TLSi_AssertionLibrary.AssertionFactory(
 	                CPSList[0],
 	                null,
 	                RazCodePorteurCPS
@@ -291,14 +291,14 @@ namespace WelnoVik
 			DMTServiceClient dmt = new DMTServiceClient();
 
 
-            AssertionFactory.LecteursGalss = new[] {"Log_SV" };
-            var CPSList = AssertionFactory.CpsList;
-            var VitaleList = AssertionFactory.VitaleList;
+            TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new[] {"Log_SV" };
+            var CPSList = TLSi_AssertionLibrary.AssertionFactory.CpsList;
+            var VitaleList = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
 
 
             // This sits outside any try, so an empty CPS or Vitale list throws straight to the
             // caller. This call always requires a Vitale signature.
-            AssertionFactory factory = new AssertionFactory(
+            TLSi_AssertionLibrary.AssertionFactory factory = new TLSi_AssertionLibrary.AssertionFactory(
 				CPSList[0],
 				VitaleList[0],
                 RazCodePorteurCPS
@@ -404,9 +404,9 @@ namespace WelnoVik
         {
             try
             {
-                AssertionFactory.LecteursGalss = new[] { "Log_SV" };
+                TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new[] { "Log_SV" };
 
-                var CPSList = AssertionFactory.CpsList;
+                var CPSList = TLSi_AssertionLibrary.AssertionFactory.CpsList;
 
                 var lignenom = (CPSList[0]).Nom.Replace('+', ';').Trim();
                 lignenom = lignenom.Replace(',', ';');
@@ -455,13 +455,13 @@ namespace WelnoVik
         {
             try
             {
-                AssertionFactory.LecteursGalss = new[] { "Log_SV" };
+                TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new[] { "Log_SV" };
 
-                var CPSList = AssertionFactory.CpsList;
-                var VitaleList = AssertionFactory.VitaleList;
+                var CPSList = TLSi_AssertionLibrary.AssertionFactory.CpsList;
+                var VitaleList = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
 
 
-                AssertionFactory factory = new AssertionFactory(
+                TLSi_AssertionLibrary.AssertionFactory factory = new TLSi_AssertionLibrary.AssertionFactory(
                     CPSList[0],
                     VitaleList[0],
                     true,"");
@@ -478,9 +478,9 @@ namespace WelnoVik
 
         public static string verifvitale(string numserie)
         {
-            AssertionFactory.LecteursGalss = new[] { "Log_SV" };
+            TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new[] { "Log_SV" };
 
-            var VitaleList = AssertionFactory.VitaleList;
+            var VitaleList = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
 
             // Example: when the card serial is "X" and numserie is "Y", State becomes Different.
             // An empty card serial leaves State as read. No try here, so an empty Vitale list

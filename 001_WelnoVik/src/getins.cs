@@ -158,14 +158,14 @@ namespace WelnoVik
             Assembly_MICA.MICA.Init();
 
 
-            AssertionFactory.LecteursGalss= new[] { "Log_SV" };
-            AssertionFactory factory;
-            var CPSList = AssertionFactory.CpsList;
+            TLSi_AssertionLibrary.AssertionFactory.LecteursGalss= new[] { "Log_SV" };
+            TLSi_AssertionLibrary.AssertionFactory factory;
+            var CPSList = TLSi_AssertionLibrary.AssertionFactory.CpsList;
 
             if (!PasDeCarteVitale) {
-                var VitaleList = AssertionFactory.VitaleList;
+                var VitaleList = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
 
-                factory = new AssertionFactory(
+                factory = new TLSi_AssertionLibrary.AssertionFactory(
                     CPSList[0],
                     VitaleList[0],
                     RazCodePorteurCPS,
@@ -174,7 +174,7 @@ namespace WelnoVik
                 factory.avecSignatureVitale = true;
             }
             else {
-                factory = new AssertionFactory(
+                factory = new TLSi_AssertionLibrary.AssertionFactory(
                     CPSList[0],
                     null,
                     RazCodePorteurCPS,

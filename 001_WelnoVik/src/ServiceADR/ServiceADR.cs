@@ -650,3 +650,243 @@ namespace WelnoVik.ServiceADR {
 }
 
 #pragma warning restore 1591
+
+namespace WelnoVik.ServiceADR {
+    using System.ServiceModel;
+    using System.Xml.Serialization;
+
+    [XmlType(Namespace="urn:siram:lps:ctxlps")]
+    public partial class IdentiteStringRef {
+        [XmlAttribute()] public string R { get; set; }
+        [XmlText()] public string Value { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:lps:ctxlps")]
+    public partial class LOGICIEL {
+        public IdentiteStringRef IDAM { get; set; }
+        public string Version { get; set; }
+        public string Instance { get; set; }
+        public string Nom { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:lps:ctxlps")]
+    [XmlRoot(Namespace="urn:siram:lps:ctxlps", IsNullable=false)]
+    public partial class ContexteLPS {
+        public string Id { get; set; }
+        public System.DateTime Temps { get; set; }
+        public string Emetteur { get; set; }
+        public LOGICIEL LPS { get; set; }
+        [XmlAttribute()] public string Nature { get; set; }
+        [XmlAttribute()] public string Version { get; set; }
+    }
+
+    [XmlType(Namespace="http://www.w3.org/2005/08/addressing")]
+    [XmlRoot("MessageID", Namespace="http://www.w3.org/2005/08/addressing", IsNullable=false)]
+    public partial class AttributedURIType {
+        [XmlAnyAttribute()] public System.Xml.XmlAttribute[] AnyAttr { get; set; }
+        [XmlText(DataType="anyURI")] public string Value { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:bam:ctxbam")]
+    [XmlRoot(Namespace="urn:siram:bam:ctxbam", IsNullable=false)]
+    public partial class ContexteBAM {
+        public string Id { get; set; }
+        public System.DateTime Temps { get; set; }
+        public string Emetteur { get; set; }
+        public System.DateTime DateRef { get; set; }
+        [XmlIgnore()] public bool DateRefSpecified { get; set; }
+        public Couverture COUVERTURE { get; set; }
+        [XmlAttribute()] public string Nature { get; set; }
+        [XmlAttribute()] public string Version { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:bam:ctxbam")]
+    public partial class Couverture {
+        public string GrandRegime { get; set; }
+        public string Organisme { get; set; }
+        public string CodeCentre { get; set; }
+        public Assure ASSURE { get; set; }
+        public Beneficiaire BENEFICIAIRE { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:bam:ctxbam")]
+    public partial class Assure {
+        public NIR Id { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:bam:ctxbam")]
+    public partial class NIR {
+        public string Num { get; set; }
+        public string Cle { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:bam:ctxbam")]
+    public partial class Beneficiaire {
+        public NIRCertifie Nir { get; set; }
+        public string DateNai { get; set; }
+        [XmlElement(DataType="integer")] public string Rang { get; set; }
+        public string Porteur { get; set; }
+    }
+
+    [XmlType(Namespace="urn:siram:bam:ctxbam")]
+    public partial class NIRCertifie {
+        public string Num { get; set; }
+        public string Cle { get; set; }
+        [XmlElement(DataType="date")] public System.DateTime DateCertification { get; set; }
+        [XmlIgnore()] public bool DateCertificationSpecified { get; set; }
+    }
+
+    [XmlRoot("Security", Namespace="http://docs.oasis-open.org/wss/2004/01/oasis-200401-wss-wssecurity-secext-1.0.xsd", IsNullable=false)]
+    [XmlType(Namespace="http://docs.oasis-open.org/wss/2004/01/oasis-200401-wss-wssecurity-secext-1.0.xsd")]
+    public partial class SecurityHeaderType {
+        [XmlAnyElement()] public System.Xml.XmlElement[] Any { get; set; }
+        [XmlAnyAttribute()] public System.Xml.XmlAttribute[] AnyAttr { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class Reponse_SE_INFO_ADR {
+        public System.DateTime DatedelaReponse { get; set; }
+        public System.DateTime DatedeReference { get; set; }
+        public CompteRendu_SE_INFO_ADR CompteRendu { get; set; }
+        public BeneficiaireDeSoins_SE_INFO_ADR BeneficiaireDeSoins { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class CompteRendu_SE_INFO_ADR {
+        public string CodeduDiagnostic { get; set; }
+        public string LibelleduDiagnostic { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class BeneficiaireDeSoins_SE_INFO_ADR {
+        public Matricule_SE_INFO_ADR NIRcertifie { get; set; }
+        public System.DateTime DatedeCertificationduNIR { get; set; }
+        [XmlIgnore()] public bool DatedeCertificationduNIRSpecified { get; set; }
+        public string NomUsuel { get; set; }
+        public string NomdeFamille { get; set; }
+        public string Prenom { get; set; }
+        public string DatedeNaissance { get; set; }
+        public string Adresseligne2 { get; set; }
+        public string Adresseligne3 { get; set; }
+        public string Adresseligne4 { get; set; }
+        public string Adresseligne5 { get; set; }
+        public string Adresseligne6 { get; set; }
+        public SituationAdministrativeAMO_SE_INFO_ADR SituationAdministrativeAMO { get; set; }
+        public Assure_SE_INFO_ADR Assure { get; set; }
+        [XmlElement("PeriodesDroitsAMO")] public PeriodesDroitsAMO_SE_INFO_ADR[] PeriodesDroitsAMO { get; set; }
+        [XmlElement("PeriodesDeCodeCouverture")] public PeriodesDeDroitsCouverture_SE_INFO_ADR[] PeriodesDeCodeCouverture { get; set; }
+        [XmlElement("AccidentDeTravailDeclare")] public AccidentDeTravailDeclare_SE_INFO_ADR[] AccidentDeTravailDeclare { get; set; }
+        public OrganismeAMO_SE_INFO_ADR AccidentDeTravailParDefaut { get; set; }
+        public SituationParticuliere_SE_INFO_ADR SituationParticuliere { get; set; }
+        public OrganismeComplementaire_SE_INFO_ADR OrganismeComplementaire { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class Matricule_SE_INFO_ADR {
+        public string Num { get; set; }
+        public string Cle { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class SituationAdministrativeAMO_SE_INFO_ADR {
+        public string RangDeNaissance { get; set; }
+        public string CodeQualite { get; set; }
+        public string CodeExistenceDeclarationdeMTt { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class Assure_SE_INFO_ADR {
+        public Matricule_SE_INFO_ADR NIRassure { get; set; }
+        public string CodeGestionAMassure { get; set; }
+        public OrganismeAMO_SE_INFO_ADR OrganismeAMO { get; set; }
+        public ServiceAMOFamille_SE_INFO_ADR ServiceAMOFamille { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class PeriodesDeDroitsEnGU_SE_INFO_ADR {
+        public System.DateTime DatedeDebutdesdroitsGU { get; set; }
+        [XmlIgnore()] public bool DatedeDebutdesdroitsGUSpecified { get; set; }
+        public System.DateTime DatedeFindesdroitsGU { get; set; }
+        [XmlIgnore()] public bool DatedeFindesdroitsGUSpecified { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_info_adr")]
+    public partial class GarantiesComplementairesEnGU_SE_INFO_ADR {
+        public string CodeGarantiesComplementairesenGU { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_req_adr")]
+    public partial class Requete_SE_REQ_ADR {
+        public System.DateTime DatedeReference { get; set; }
+        public BeneficiaireDeSoins_SE_REQ_ADR BeneficiaireDeSoins { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_req_adr")]
+    public partial class BeneficiaireDeSoins_SE_REQ_ADR {
+        public Matricule_SE_REQ_ADR NIRcertifie { get; set; }
+        public string DatedeNaissance { get; set; }
+        public SituationAdministrativeAMO_SE_REQ_ADR SituationAdministrativeAMO { get; set; }
+        public Assure_SE_REQ_ADR Assure { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_req_adr")]
+    public partial class Matricule_SE_REQ_ADR {
+        public string Num { get; set; }
+        public string Cle { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_req_adr")]
+    public partial class SituationAdministrativeAMO_SE_REQ_ADR {
+        public string RangdeNaissance { get; set; }
+    }
+
+    [XmlType(Namespace="urn:ir:se_req_adr")]
+    public partial class Assure_SE_REQ_ADR {
+        public Matricule_SE_REQ_ADR NIRassure { get; set; }
+    }
+
+    [MessageContract(IsWrapped=false)]
+    public partial class acquerirLesDroitsRequest {
+        [MessageHeader(Name="Security", Namespace="http://docs.oasis-open.org/wss/2004/01/oasis-200401-wss-wssecurity-secext-1.0.xsd")] public SecurityHeaderType Security;
+        [MessageHeader(Namespace="urn:siram:lps:ctxlps")] public ContexteLPS ContexteLPS;
+        [MessageHeader(Namespace="http://www.w3.org/2005/08/addressing")] public AttributedURIType MessageID;
+        [MessageHeader(Namespace="urn:siram:bam:ctxbam")] public ContexteBAM ContexteBAM;
+        [MessageBodyMember(Namespace="urn:ir:se_req_adr", Order=0)] public Requete_SE_REQ_ADR Requete;
+    }
+
+    [MessageContract(IsWrapped=false)]
+    public partial class acquerirLesDroitsResponse {
+        [MessageBodyMember(Namespace="urn:ir:se_info_adr", Order=0)] public Reponse_SE_INFO_ADR Reponse;
+    }
+
+    [ServiceContract(Namespace="urn:ir:adr", ConfigurationName="ADRServicePortType")]
+    public interface ADRServicePortType {
+        [OperationContract(Action="urn:ir:adr/acquerirLesDroits", ReplyAction="*")]
+        [XmlSerializerFormat(SupportFaults=true)]
+        acquerirLesDroitsResponse acquerirLesDroits(acquerirLesDroitsRequest request);
+
+    }
+
+    public partial class ADRServicePortTypeClient : ClientBase<ADRServicePortType>, ADRServicePortType {
+
+        public ADRServicePortTypeClient() {
+        }
+
+        public ADRServicePortTypeClient(string endpointConfigurationName) : base(endpointConfigurationName) {
+        }
+
+        acquerirLesDroitsResponse ADRServicePortType.acquerirLesDroits(acquerirLesDroitsRequest request) {
+            return base.Channel.acquerirLesDroits(request);
+        }
+
+        public Reponse_SE_INFO_ADR acquerirLesDroits(SecurityHeaderType Security, ContexteLPS ContexteLPS, AttributedURIType MessageID, ContexteBAM ContexteBAM, Requete_SE_REQ_ADR Requete) {
+            acquerirLesDroitsRequest inValue = new acquerirLesDroitsRequest();
+            inValue.Security = Security;
+            inValue.ContexteLPS = ContexteLPS;
+            inValue.MessageID = MessageID;
+            inValue.ContexteBAM = ContexteBAM;
+            inValue.Requete = Requete;
+            return ((ADRServicePortType)(this)).acquerirLesDroits(inValue).Reponse;
+        }
+    }
+}
