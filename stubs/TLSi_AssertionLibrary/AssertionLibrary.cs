@@ -31,6 +31,8 @@ namespace TLSi_AssertionLibrary
         public CarteVitaleState State { get; set; }
     }
 
+    /// <summary>Serializable: Mono's WCF client proxy carries the inspector's exception across a remoting boundary.</summary>
+    [Serializable]
     public class AssertionException : Exception
     {
         public string erreur;
@@ -38,6 +40,12 @@ namespace TLSi_AssertionLibrary
         public AssertionException(string erreur) : base(erreur)
         {
             this.erreur = erreur;
+        }
+
+        protected AssertionException(System.Runtime.Serialization.SerializationInfo info, System.Runtime.Serialization.StreamingContext context)
+            : base(info, context)
+        {
+            erreur = Message;
         }
     }
 

@@ -31,11 +31,22 @@ namespace WelnoVik.ServiceAATv2 {
         [XmlAttribute()] public string Version { get; set; }
     }
 
-    [XmlType(Namespace="http://www.w3.org/2005/08/addressing")]
     [XmlRoot("MessageID", Namespace="http://www.w3.org/2005/08/addressing", IsNullable=false)]
-    public partial class AttributedURIType {
-        [XmlAnyAttribute()] public System.Xml.XmlAttribute[] AnyAttr { get; set; }
-        [XmlText(DataType="anyURI")] public string Value { get; set; }
+    public partial class AttributedURIType : System.Xml.Serialization.IXmlSerializable {
+        public string Value { get; set; }
+
+        // Written as the element's text, as WS-Addressing reads it, by either serializer.
+        System.Xml.Schema.XmlSchema System.Xml.Serialization.IXmlSerializable.GetSchema() {
+            return null;
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.ReadXml(System.Xml.XmlReader reader) {
+            this.Value = reader.ReadElementContentAsString();
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.WriteXml(System.Xml.XmlWriter writer) {
+            writer.WriteString(this.Value);
+        }
     }
 
     [XmlType(Namespace="urn:siram:bam:ctxbam")]
@@ -377,22 +388,26 @@ namespace WelnoVik.ServiceAATv2 {
         [MessageBodyMember(Namespace="http://www.cnamts.fr/CertificatMedical", Order=0)] public CreerFluxAATv2Response CreerFluxAATv2Response;
     }
 
-    [ServiceContract(Namespace="http://www.cnamts.fr/CertificatMedical", ConfigurationName="AATv2ServicePortType")]
+    [ServiceContract(Namespace="http://www.cnamts.fr/CertificatMedical", ConfigurationName="ServiceAATv2.AATv2ServicePortType")]
     public interface AATv2ServicePortType {
         [OperationContract(Action="http://www.cnamts.fr/CertificatMedical/GetVersionsReferentiel", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         GetVersionsReferentielResponseMessage GetVersionsReferentiel(GetVersionsReferentielMessage request);
 
         [OperationContract(Action="http://www.cnamts.fr/CertificatMedical/GetListeMotifs", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         GetListeMotifsResponseMessage GetListeMotifs(GetListeMotifsMessage request);
 
         [OperationContract(Action="http://www.cnamts.fr/CertificatMedical/GetDureesIndicatives", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         GetDureesIndicativesResponseMessage GetDureesIndicatives(GetDureesIndicativesMessage request);
 
         [OperationContract(Action="http://www.cnamts.fr/CertificatMedical/CreerFluxAAT", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         CreerFluxAATResponseMessage CreerFluxAAT(CreerFluxAATMessage request);
 
     }

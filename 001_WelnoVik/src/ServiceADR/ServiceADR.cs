@@ -680,11 +680,22 @@ namespace WelnoVik.ServiceADR {
         [XmlAttribute()] public string Version { get; set; }
     }
 
-    [XmlType(Namespace="http://www.w3.org/2005/08/addressing")]
     [XmlRoot("MessageID", Namespace="http://www.w3.org/2005/08/addressing", IsNullable=false)]
-    public partial class AttributedURIType {
-        [XmlAnyAttribute()] public System.Xml.XmlAttribute[] AnyAttr { get; set; }
-        [XmlText(DataType="anyURI")] public string Value { get; set; }
+    public partial class AttributedURIType : System.Xml.Serialization.IXmlSerializable {
+        public string Value { get; set; }
+
+        // Written as the element's text, as WS-Addressing reads it, by either serializer.
+        System.Xml.Schema.XmlSchema System.Xml.Serialization.IXmlSerializable.GetSchema() {
+            return null;
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.ReadXml(System.Xml.XmlReader reader) {
+            this.Value = reader.ReadElementContentAsString();
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.WriteXml(System.Xml.XmlWriter writer) {
+            writer.WriteString(this.Value);
+        }
     }
 
     [XmlType(Namespace="urn:siram:bam:ctxbam")]
@@ -859,10 +870,11 @@ namespace WelnoVik.ServiceADR {
         [MessageBodyMember(Namespace="urn:ir:se_info_adr", Order=0)] public Reponse_SE_INFO_ADR Reponse;
     }
 
-    [ServiceContract(Namespace="urn:ir:adr", ConfigurationName="ADRServicePortType")]
+    [ServiceContract(Namespace="urn:ir:adr", ConfigurationName="ServiceADR.ADRServicePortType")]
     public interface ADRServicePortType {
         [OperationContract(Action="urn:ir:adr/acquerirLesDroits", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         acquerirLesDroitsResponse acquerirLesDroits(acquerirLesDroitsRequest request);
 
     }

@@ -31,11 +31,22 @@ namespace WelnoVik.ServiceALD {
         [XmlAttribute()] public string Version { get; set; }
     }
 
-    [XmlType(Namespace="http://www.w3.org/2005/08/addressing")]
     [XmlRoot("MessageID", Namespace="http://www.w3.org/2005/08/addressing", IsNullable=false)]
-    public partial class AttributedURIType {
-        [XmlAnyAttribute()] public System.Xml.XmlAttribute[] AnyAttr { get; set; }
-        [XmlText(DataType="anyURI")] public string Value { get; set; }
+    public partial class AttributedURIType : System.Xml.Serialization.IXmlSerializable {
+        public string Value { get; set; }
+
+        // Written as the element's text, as WS-Addressing reads it, by either serializer.
+        System.Xml.Schema.XmlSchema System.Xml.Serialization.IXmlSerializable.GetSchema() {
+            return null;
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.ReadXml(System.Xml.XmlReader reader) {
+            this.Value = reader.ReadElementContentAsString();
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.WriteXml(System.Xml.XmlWriter writer) {
+            writer.WriteString(this.Value);
+        }
     }
 
     [XmlType(Namespace="urn:siram:bam:ctxbam")]
@@ -138,10 +149,11 @@ namespace WelnoVik.ServiceALD {
         [MessageBodyMember(Namespace="urn:ir:ald", Order=0)] public listerResponse listerResponse;
     }
 
-    [ServiceContract(Namespace="urn:ir:ald", ConfigurationName="AffectionLongueDureeService")]
+    [ServiceContract(Namespace="urn:ir:ald", ConfigurationName="ServiceALD.AffectionLongueDureeService")]
     public interface AffectionLongueDureeService {
         [OperationContract(Action="urn:ir:ald/lister", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         listerResponseMessage lister(listerMessage request);
 
     }

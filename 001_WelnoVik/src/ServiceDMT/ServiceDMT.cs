@@ -31,11 +31,22 @@ namespace WelnoVik.ServiceDMT {
         [XmlAttribute()] public string Version { get; set; }
     }
 
-    [XmlType(Namespace="http://www.w3.org/2005/08/addressing")]
     [XmlRoot("MessageID", Namespace="http://www.w3.org/2005/08/addressing", IsNullable=false)]
-    public partial class AttributedURIType {
-        [XmlAnyAttribute()] public System.Xml.XmlAttribute[] AnyAttr { get; set; }
-        [XmlText(DataType="anyURI")] public string Value { get; set; }
+    public partial class AttributedURIType : System.Xml.Serialization.IXmlSerializable {
+        public string Value { get; set; }
+
+        // Written as the element's text, as WS-Addressing reads it, by either serializer.
+        System.Xml.Schema.XmlSchema System.Xml.Serialization.IXmlSerializable.GetSchema() {
+            return null;
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.ReadXml(System.Xml.XmlReader reader) {
+            this.Value = reader.ReadElementContentAsString();
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.WriteXml(System.Xml.XmlWriter writer) {
+            writer.WriteString(this.Value);
+        }
     }
 
     [XmlType(Namespace="urn:siram:bam:ctxbam")]
@@ -261,12 +272,12 @@ namespace WelnoVik.ServiceDMT {
     }
 
     [XmlType(Namespace="http://www.sesam-vitale.fr/XMLschemas/CPS")]
-    public partial class type_identifiantNational {
+    public partial class type_identifiantNational : type_identifiant {
         [XmlAttribute()] public string type { get; set; }
     }
 
     [XmlType(Namespace="http://www.sesam-vitale.fr/XMLschemas/CPS")]
-    public partial class type_identifiantType {
+    public partial class type_identifiantType : type_identifiant {
         [XmlAttribute()] public string type { get; set; }
     }
 
@@ -318,7 +329,7 @@ namespace WelnoVik.ServiceDMT {
     }
 
     [XmlType(Namespace="http://www.sesam-vitale.fr/XMLschemas/Vitale")]
-    public partial class type_NIRcertifie {
+    public partial class type_NIRcertifie : type_NIR {
         [XmlAttribute(DataType="date")] public System.DateTime dateCertification { get; set; }
         [XmlIgnore()] public bool dateCertificationSpecified { get; set; }
     }
@@ -432,14 +443,16 @@ namespace WelnoVik.ServiceDMT {
         [MessageBodyMember(Namespace="urn:ir:si_infomt", Order=0)] public SI_INFOMT_SI_INFOMT SI_INFOMT;
     }
 
-    [ServiceContract(Namespace="http://www.InterRegimes.fr/DeclarationMedecinTraitant", ConfigurationName="DMTServicePortType")]
+    [ServiceContract(Namespace="http://www.InterRegimes.fr/DeclarationMedecinTraitant", ConfigurationName="ServiceDMT.DMTServicePortType")]
     public interface DMTServicePortType {
         [OperationContract(Action="http://www.InterRegimes.fr/DeclarationMedecinTraitant/TeledeclarerMT", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         TeledeclarerMTResponseMessage TeledeclarerMT(TeledeclarerMTMessage request);
 
         [OperationContract(Action="http://www.InterRegimes.fr/DeclarationMedecinTraitant/LireMT", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         LireMTResponseMessage LireMT(LireMTMessage request);
 
     }

@@ -31,11 +31,22 @@ namespace WelnoVik.ServiceINSI {
         [XmlAttribute()] public string Version { get; set; }
     }
 
-    [XmlType(Namespace="http://www.w3.org/2005/08/addressing")]
     [XmlRoot("MessageID", Namespace="http://www.w3.org/2005/08/addressing", IsNullable=false)]
-    public partial class AttributedURIType {
-        [XmlAnyAttribute()] public System.Xml.XmlAttribute[] AnyAttr { get; set; }
-        [XmlText(DataType="anyURI")] public string Value { get; set; }
+    public partial class AttributedURIType : System.Xml.Serialization.IXmlSerializable {
+        public string Value { get; set; }
+
+        // Written as the element's text, as WS-Addressing reads it, by either serializer.
+        System.Xml.Schema.XmlSchema System.Xml.Serialization.IXmlSerializable.GetSchema() {
+            return null;
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.ReadXml(System.Xml.XmlReader reader) {
+            this.Value = reader.ReadElementContentAsString();
+        }
+
+        void System.Xml.Serialization.IXmlSerializable.WriteXml(System.Xml.XmlWriter writer) {
+            writer.WriteString(this.Value);
+        }
     }
 
     [XmlType(Namespace="urn:siram:bam:ctxbam")]
@@ -173,14 +184,16 @@ namespace WelnoVik.ServiceINSI {
         [MessageBodyMember(Namespace="http://www.cnamts.fr/ServiceIdentiteNational", Order=0)] public Resultat Resultat;
     }
 
-    [ServiceContract(Namespace="http://www.cnamts.fr/ServiceIdentiteNational", ConfigurationName="CIRService")]
+    [ServiceContract(Namespace="http://www.cnamts.fr/ServiceIdentiteNational", ConfigurationName="ServiceINSI.CIRService")]
     public interface CIRService {
         [OperationContract(Action="http://www.cnamts.fr/ServiceIdentiteNational/rechercherInsAvecTraitsIdentite", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         rechercherInsResponse rechercherInsAvecTraitsIdentite(rechercherInsAvecTraitsIdentite request);
 
         [OperationContract(Action="http://www.cnamts.fr/ServiceIdentiteNational/rechercherInsAvecCarteVitale", ReplyAction="*")]
         [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
         rechercherInsResponse rechercherInsAvecCarteVitale(rechercherInsAvecCarteVitale request);
 
     }
