@@ -294,6 +294,43 @@ namespace WelnoVik
 
             }
 		}
+	        /// <summary>
+        /// Asks the INSi service to verify an identity given as
+        /// "INS;Cle;OID;NomNaissance;Prenom;Sexe;DateNaissance;LieuNaissance;" (the CPS card alone
+        /// signs). Writes the Resultat to fichierreponse and returns "OK;CodeCR;LibelleCR;".
+        /// </summary>
+        public static string verifierINS(string emetteur, ContexteBAM ctxbam, string fichierreponse, bool RazCodePorteurCPS, string guidinstallation, string traits, string adrinfo)
+        {
+            ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12;
+            ContexteLPS ctxlps = createContexteLPS(emetteur, "IDAM_PLACEHOLDER_2", "3.30", guidinstallation);
+            AttributedURIType messageid = createMessageID();
+            CIRServiceClient cir = new CIRServiceClient();
+            TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new[] { "Log_SV" };
+            var factory = new TLSi_AssertionLibrary.AssertionFactory(TLSi_AssertionLibrary.AssertionFactory.CpsList[0], null, RazCodePorteurCPS, adrinfo);
+            factory.avecSignatureVitale = false;
+            cir.Endpoint.Behaviors.Add(new AssertionMessageInspector(factory));
+
+            var champs = traits.Split(';');
+            var identite = new IdentiteAVerifier();
+            identite.IdIndividu = new Matricule { NumIdentifiant = champs[0], Cle = champs[1] };
+            identite.OID = champs[2];
+            identite.TIQ = new TraitsDIdentite { NomNaissance = champs[3], Prenom = champs[4], Sexe = champs[5], DateNaissance = champs[6], LieuNaissance = champs[7] };
+            try
+            {
+                Resultat resultat = cir.verifierIns(new AssertionType[1], ctxlps, messageid, ctxbam, identite);
+                using (var fichier = new FileStream(fichierreponse, FileMode.Create))
+                    new XmlSerializer(typeof(Resultat)).Serialize(fichier, resultat);
+                return "OK;" + resultat.CR.CodeCR + ";" + resultat.CR.LibelleCR + ";";
+            }
+            catch (AssertionException ex)
+            {
+                return "NOK;ASSERTION;" + ex.erreur + ";;";
+            }
+            catch (Exception ex)
+            {
+                return "NOK;EXCEPTION;" + ex.Message;
+            }
+        }
 	}
 
 	/// <summary>

@@ -14,7 +14,7 @@ Imports System.Xml.Xsl
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Data.OleDb
-Imports WelnoVik.ServiceAAT
+Imports WelnoVik.ServiceAATv2
 Imports WelnoVik.ServiceADR
 Imports WelnoVik.Aat
 Imports System.IO.Compression
@@ -167,7 +167,7 @@ Public Class Form1
         Dim strBLOC101 As String = BLOC101
         szBLOC101 = strBLOC101.Split(szSeparateurVariable)
 
-        Dim dataclient As New HRITest.type_donneesClient
+        Dim dataclient As New DMTITest.type_donneesClient
 
 
         szDemande.donneesCPS = New HRITest.type_donnees_CPS
@@ -191,8 +191,8 @@ Public Class Form1
 
         ' VB array bounds are inclusive, so szAuto(1) has two slots. Only slot 0 is filled and the
         ' other stays Nothing.
-        Dim szAuto(1) As HRITest.type_autorisation
-        szAuto(0) = New HRITest.type_autorisation
+        Dim szAuto(1) As DMTITest.type_autorisation
+        szAuto(0) = New DMTITest.type_autorisation
         szAuto(0).Value = "<NUMERO_AUTORISATION>"
         szAuto(0).type = "04"
         szAuto(0).version = "2.60"
@@ -200,7 +200,7 @@ Public Class Form1
 
         szDemande.donneesVitale = New HRITest.type_donnees_vitale
         szDemande.donneesVitale.carte = New HRITest.type_support_carte
-        szDemande.donneesVitale.carte.identificationExterne = New HRITest.type_identification_externe
+        szDemande.donneesVitale.carte.identificationExterne = New DMTV3.type_identification_externe
         Dim numserie As String
         ' Left-pads the card serial with zeros to exactly 12 characters, so "467129070" becomes
         ' "000467129070". Only the rightmost 12 characters are kept, so a longer serial loses its
@@ -209,43 +209,43 @@ Public Class Form1
         szDemande.donneesVitale.carte.identificationExterne.numSerie = numserie
         ' T is the default. The Select below overrides it only for R and D, so any other value in
         ' field 1 keeps T.
-        szDemande.donneesVitale.carte.nature = HRITest.type_nature.T
+        szDemande.donneesVitale.carte.nature = DMTV3.type_nature.T
 
         Select Case szBLOC101(1)
             Case "T"
-                szDemande.donneesVitale.carte.nature = HRITest.type_nature.T
+                szDemande.donneesVitale.carte.nature = DMTV3.type_nature.T
             Case "R"
-                szDemande.donneesVitale.carte.nature = HRITest.type_nature.R
+                szDemande.donneesVitale.carte.nature = DMTV3.type_nature.R
             Case "D"
-                szDemande.donneesVitale.carte.nature = HRITest.type_nature.D
+                szDemande.donneesVitale.carte.nature = DMTV3.type_nature.D
         End Select
 
 
-        Dim organisme As New HRITest.type_organisme
+        Dim organisme As New DMTV3.type_organisme
         ' BLOC101 fields 10, 11 and 12 carry regime, caisse and centre. Fields 8 and 9 carry the
         ' insured matricule and its key.
         organisme.codeRegime = szBLOC101(10)
         organisme.codeCaisse = szBLOC101(11)
         organisme.codeCentre = szBLOC101(12)
-        szDemande.donneesVitale.contratAMO = New HRITest.type_contratAMO
+        szDemande.donneesVitale.contratAMO = New DMTV3.type_contratAMO
         szDemande.donneesVitale.contratAMO.organismeAMO = organisme
-        szDemande.donneesVitale.contratAMO.matriculeAssure = New HRITest.type_NIR
+        szDemande.donneesVitale.contratAMO.matriculeAssure = New DMTV3.type_NIR_cle_required
         szDemande.donneesVitale.contratAMO.matriculeAssure.Value = szBLOC101(8)
         szDemande.donneesVitale.contratAMO.matriculeAssure.cle = szBLOC101(9)
 
-        szDemande.donneesVitale.beneficiaire = New HRITest.type_beneficiaire
-        szDemande.donneesVitale.beneficiaire.identite = New HRITest.type_identite
-        szDemande.donneesVitale.beneficiaire.identite.nomDetaille = New HRITest.type_nomDetaille
+        szDemande.donneesVitale.beneficiaire = New DMTV3.type_beneficiaire
+        szDemande.donneesVitale.beneficiaire.identite = New DMTV3.type_identite
+        szDemande.donneesVitale.beneficiaire.identite.nomDetaille = New DMTV3.type_nomDetaille
         ' BLOC104 field 2 fills both family and usual name. Field 3 is the first name, 9 and 10
         ' are the certified NIR and its key, and 13 is the birth rank.
         szDemande.donneesVitale.beneficiaire.identite.nomDetaille.nomFamille = szBLOC104(2)
         szDemande.donneesVitale.beneficiaire.identite.nomDetaille.nomUsuel = szBLOC104(2)
         szDemande.donneesVitale.beneficiaire.identite.nomDetaille.prenom = szBLOC104(3)
-        szDemande.donneesVitale.beneficiaire.identite.NIRcertifie = New HRITest.type_NIRcertifie
+        szDemande.donneesVitale.beneficiaire.identite.NIRcertifie = New DMTV3.type_NIRcertifie
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.dateCertification = New Date(2007, 6, 7)
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.cle = szBLOC104(10)
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.Value = szBLOC104(9)
-        szDemande.donneesVitale.beneficiaire.identite.dateNaissance = New HRITest.type_naissance
+        szDemande.donneesVitale.beneficiaire.identite.dateNaissance = New DMTV3.type_naissance
         szDemande.donneesVitale.beneficiaire.identite.dateNaissance.Value = "1950-19-01"
         szDemande.donneesVitale.beneficiaire.identite.dateNaissance.rang = szBLOC104(13)
 
@@ -373,7 +373,7 @@ Public Class Form1
         Dim szSeparateurVariable As String
 
         Dim szCertif As X509Certificate2
-        Dim szDemande As New DMTITest.type_TeledeclarerMT
+        Dim szDemande As New DMTV3.type_teledeclarerMT
 
         szSeparateurVariable = ";"
 
@@ -386,17 +386,17 @@ Public Class Form1
         szBLOC101 = strBLOC101.Split(szSeparateurVariable)
 
 
-        szDemande.donneesCPS = New DMTITest.type_donnees_CPS
+        szDemande.donneesCPS = New DMTV3.type_donnees_CPS
         szDemande.donneesCPS.niveau = "01.00"
 
-        szDemande.donneesCPS.porteur = New DMTITest.type_porteur
+        szDemande.donneesCPS.porteur = New DMTV3.type_porteur
         szDemande.donneesCPS.porteur.nomPatronymique = szVariable(6)
         szDemande.donneesCPS.porteur.prenomUsuel = szVariable(7)
 
-        Dim SE As New DMTITest.type_situationExercice
-        Dim SF As New DMTITest.type_situationFacturation
+        Dim SE As New DMTV3.type_situationExercice
+        Dim SF As New DMTV3.type_situationFacturation
 
-        Dim ID As New DMTITest.type_identifiantType
+        Dim ID As New DMTV3.type_identifiantType
         ID.cle = szVariable(4)
         ID.Value = szVariable(3)
         SF.identifiantFacturation = ID
@@ -412,56 +412,56 @@ Public Class Form1
         szAuto(0).version = "2.60"
         dataclient.autorisation = szAuto
 
-        szDemande.donneesVitale = New DMTITest.type_donnees_vitale
-        szDemande.donneesVitale.carte = New DMTITest.type_support_carte
-        szDemande.donneesVitale.carte.identificationExterne = New DMTITest.type_identification_externe
+        szDemande.donneesVitale = New DMTV3.type_donnees_vitale
+        szDemande.donneesVitale.carte = New DMTV3.type_support_carte
+        szDemande.donneesVitale.carte.identificationExterne = New DMTV3.type_identification_externe
         Dim numserie As String
         ' Same 12-character zero padding as the history request.
         numserie = Strings.Right("000000000000" & szBLOC101(2), 12)
         szDemande.donneesVitale.carte.identificationExterne.numSerie = numserie
-        szDemande.donneesVitale.carte.nature = DMTITest.type_nature.T
+        szDemande.donneesVitale.carte.nature = DMTV3.type_nature.T
 
         Select Case szBLOC101(1)
             Case "T"
-                szDemande.donneesVitale.carte.nature = DMTITest.type_nature.T
+                szDemande.donneesVitale.carte.nature = DMTV3.type_nature.T
             Case "R"
-                szDemande.donneesVitale.carte.nature = DMTITest.type_nature.R
+                szDemande.donneesVitale.carte.nature = DMTV3.type_nature.R
             Case "D"
-                szDemande.donneesVitale.carte.nature = DMTITest.type_nature.D
+                szDemande.donneesVitale.carte.nature = DMTV3.type_nature.D
         End Select
 
 
-        Dim organisme As New DMTITest.type_organisme
+        Dim organisme As New DMTV3.type_organisme
         organisme.codeRegime = szBLOC101(10)
         organisme.codeCaisse = szBLOC101(11)
         organisme.codeCentre = szBLOC101(12)
-        szDemande.donneesVitale.contratAMO = New DMTITest.type_contratAMO
+        szDemande.donneesVitale.contratAMO = New DMTV3.type_contratAMO
         szDemande.donneesVitale.contratAMO.organismeAMO = organisme
-        szDemande.donneesVitale.contratAMO.matriculeAssure = New DMTITest.type_NIR
+        szDemande.donneesVitale.contratAMO.matriculeAssure = New DMTV3.type_NIR_cle_required
         szDemande.donneesVitale.contratAMO.matriculeAssure.Value = szBLOC101(8)
         szDemande.donneesVitale.contratAMO.matriculeAssure.cle = szBLOC101(9)
 
-        szDemande.donneesVitale.beneficiaire = New DMTITest.type_beneficiaire
+        szDemande.donneesVitale.beneficiaire = New DMTV3.type_beneficiaire
         szDemande.donneesVitale.beneficiaire.porteur = "1"
-        szDemande.donneesVitale.beneficiaire.identite = New DMTITest.type_identite
-        szDemande.donneesVitale.beneficiaire.identite.nomDetaille = New DMTITest.type_nomDetaille
+        szDemande.donneesVitale.beneficiaire.identite = New DMTV3.type_identite
+        szDemande.donneesVitale.beneficiaire.identite.nomDetaille = New DMTV3.type_nomDetaille
         szDemande.donneesVitale.beneficiaire.identite.nomDetaille.nomFamille = szBLOC104(2)
         szDemande.donneesVitale.beneficiaire.identite.nomDetaille.prenom = szBLOC104(3)
-        szDemande.donneesVitale.beneficiaire.identite.NIRcertifie = New DMTITest.type_NIRcertifie
+        szDemande.donneesVitale.beneficiaire.identite.NIRcertifie = New DMTV3.type_NIRcertifie
         ' BLOC104 field 11 must start with yyyyMMdd, so "200706070000" gives 7 June 2007. CInt
         ' raises on non-digits or on a field shorter than 8 characters, and New Date raises on an
         ' impossible month or day. Nothing here catches either.
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.dateCertification = New Date(CInt(Strings.Left(szBLOC104(11), 4)), CInt(Mid(szBLOC104(11), 5, 2)), CInt(Mid(szBLOC104(11), 7, 2)))
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.cle = szBLOC104(10)
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.Value = szBLOC104(9)
-        szDemande.donneesVitale.beneficiaire.identite.dateNaissance = New DMTITest.type_naissance
+        szDemande.donneesVitale.beneficiaire.identite.dateNaissance = New DMTV3.type_naissance
         ' The birth date is cut as text, not parsed, into yyyy-MM-dd: "195019010000" gives
         ' "1950-19-01".
         szDemande.donneesVitale.beneficiaire.identite.dateNaissance.Value = Strings.Left(szBLOC104(12), 4) & "-" & Mid(szBLOC104(12), 5, 2) & "-" & Mid(szBLOC104(12), 7, 2)
         szDemande.donneesVitale.beneficiaire.identite.dateNaissance.rang = szBLOC104(13)
 
         Dim serializerDemande As XmlSerializer
-        serializerDemande = New XmlSerializer(GetType(DMTITest.type_TeledeclarerMT))
+        serializerDemande = New XmlSerializer(GetType(DMTV3.type_teledeclarerMT))
         fs = New FileStream(SVJob.AppPath & "\demandemt.xml", FileMode.Create)
         serializerDemande.Serialize(fs, szDemande)
         fs.Dispose()
@@ -476,10 +476,10 @@ Public Class Form1
 
         ' Same split as the history request: only the call and the saved answer are guarded.
         Try
-            Dim resultat As DMTITest.type_TeledeclarerMTResponse
+            Dim resultat As DMTV3.type_teledeclarerMTResponse
             resultat = szRepHPM.CallTeledeclarerMT(szDemande)
             Dim serializer As XmlSerializer
-            serializer = New XmlSerializer(GetType(DMTITest.type_TeledeclarerMTResponse))
+            serializer = New XmlSerializer(GetType(DMTV3.type_teledeclarerMTResponse))
             fs = New FileStream(SVJob.AppPath & "\reponsedmt.xml", FileMode.Create)
             serializer.Serialize(fs, resultat)
             fs.Dispose()
@@ -948,7 +948,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub ElementHost1_ChildChanged(sender As Object, e As System.Windows.Forms.Integration.ChildChangedEventArgs)
+    Private Sub ElementHost1_ChildChanged(sender As Object, e As EventArgs)
 
     End Sub
 

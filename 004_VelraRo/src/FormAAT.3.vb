@@ -256,14 +256,14 @@ Partial Public Class FormAAT
             ' Any read or deserialization error is ignored. If the error comes after the INI date
             ' is read, that date is kept; otherwise yesterday's date stays and forces a refresh.
             Try
-                Dim serializer As XmlSerializer = New XmlSerializer(GetType(WelnoVik.ServiceAAT.GetVersionsReferentielResponse))
+                Dim serializer As XmlSerializer = New XmlSerializer(GetType(WelnoVik.ServiceAATv2.GetVersionsReferentielResponse))
                 Dim AnalyseF As FileInfo = New FileInfo(FichierReferentielY)
                 ' If the INI has no stored date, the last write date of the cached reply file is
                 ' used instead.
                 DerniereVerifRef = Lire_Ini("AAT", "AAT_REF_DATE", AnalyseF.LastWriteTime.ToShortDateString, AppIni)
                 ' Open a file to read from .
                 Dim fs As New FileStream(FichierReferentielY, System.IO.FileMode.Open)
-                Dim Resultats As WelnoVik.ServiceAAT.GetVersionsReferentielResponse = serializer.Deserialize(fs)
+                Dim Resultats As WelnoVik.ServiceAATv2.GetVersionsReferentielResponse = serializer.Deserialize(fs)
                 DerniereVerifM = Resultats.GetVersionReferentielReturn.VersionMotifs
                 DerniereVerifD = Resultats.GetVersionReferentielReturn.VersionDureesIndicatives
                 BtReferentiel.Text = "Référentiel AAT > Motifs : " & Resultats.GetVersionReferentielReturn.VersionMotifs & " / Durées :" & Resultats.GetVersionReferentielReturn.VersionDureesIndicatives & " (contrôlé le :" & DerniereVerifRef & ")"

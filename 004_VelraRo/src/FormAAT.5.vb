@@ -10,7 +10,6 @@ Imports System.IO
 Partial Public Class FormAAT
     Inherits System.Windows.Forms.Form
 
-    Declare Function CallWindowProc Lib "user32" Alias "CallWindowProcA" (ByVal lpPrevWndFunc As Long, ByVal hwnd As Long, ByVal Msg As Long, ByVal wParam As Long, ByVal lParam As Long) As Long
     'PROCEDURE DE REMPLISSAGE DE L'AAT
     Public Sub AAT_PDF(ByVal PdfIn As String, ByVal PdfOut As String)
         Dim Benef() As String

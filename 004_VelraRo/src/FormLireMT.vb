@@ -155,7 +155,7 @@ Public Class FormLireMT
     ''' out the same rows and differ only in the response type they read. MT3ex also adds a blank
     ''' paragraph and keeps the default cell border.
     ''' </summary>
-    Public Sub PDF_AccuseReception(ByVal e As VelraRo.DMTITest.type_TeledeclarerMTResponse, ByVal afile As String)
+    Public Sub PDF_AccuseReception(ByVal e As VelraRo.DMTV3.type_teledeclarerMTResponse, ByVal afile As String)
         Dim table As PdfPTable
         Dim tabcps1() As String
         Dim tabcps2() As String
@@ -1154,30 +1154,30 @@ Public Class FormLireMT
     ''' another. Any other Mode or Purpose leaves collectionCPS unset, which lands in the catch just
     ''' like an empty match.
     ''' </summary>
-    Public Function GetCPSCertificatPurPose(ByVal Mode As String, ByVal Purpose As String) As Security.Cryptography.X509Certificates.X509Certificate2
+    Public Function GetCPSCertificatPurPose(ByVal Mode As String, ByVal Purpose As String) As System.Security.Cryptography.X509Certificates.X509Certificate2
         Dim OID As String
         Dim message As String
-        Dim vcertif As New Security.Cryptography.X509Certificates.X509Certificate2
+        Dim vcertif As New System.Security.Cryptography.X509Certificates.X509Certificate2
         Try
-            Dim myStore As New Security.Cryptography.X509Certificates.X509Store("MY", Security.Cryptography.X509Certificates.StoreLocation.CurrentUser)
-            myStore.Open(Security.Cryptography.X509Certificates.OpenFlags.OpenExistingOnly)
-            Dim collection As Security.Cryptography.X509Certificates.X509Certificate2Collection
+            Dim myStore As New System.Security.Cryptography.X509Certificates.X509Store("MY", System.Security.Cryptography.X509Certificates.StoreLocation.CurrentUser)
+            myStore.Open(System.Security.Cryptography.X509Certificates.OpenFlags.OpenExistingOnly)
+            Dim collection As System.Security.Cryptography.X509Certificates.X509Certificate2Collection
             collection = myStore.Certificates
-            Dim collectionCPS As Security.Cryptography.X509Certificates.X509Certificate2Collection
+            Dim collectionCPS As System.Security.Cryptography.X509Certificates.X509Certificate2Collection
             Select Case Mode
                 Case "T", "D"
                     Select Case Purpose
                         Case "AUTH"
-                            collectionCPS = collection.Find(Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.9.1.1.1.1", False)
+                            collectionCPS = collection.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.9.1.1.1.1", False)
                         Case "SIGN"
-                            collectionCPS = collection.Find(Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.9.1.1.2.1", False)
+                            collectionCPS = collection.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.9.1.1.2.1", False)
                     End Select
                 Case "R"
                     Select Case Purpose
                         Case "AUTH"
-                            collectionCPS = collection.Find(Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.8.1.1.1.1", False)
+                            collectionCPS = collection.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.8.1.1.1.1", False)
                         Case "SIGN"
-                            collectionCPS = collection.Find(Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.8.1.1.2.1", False)
+                            collectionCPS = collection.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.8.1.1.2.1", False)
                     End Select
             End Select
 

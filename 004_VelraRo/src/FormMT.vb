@@ -147,7 +147,7 @@ Public Class FormMT
     ''' <summary>
     ''' Writes the acknowledgement PDF from the card data and the response of the DMTITest service.
     ''' </summary>
-    Public Sub PDF_AccuseReception(ByVal e As DMTITest.type_TeledeclarerMTResponse, ByVal afile As String)
+    Public Sub PDF_AccuseReception(ByVal e As DMTV3.type_teledeclarerMTResponse, ByVal afile As String)
         Dim Rupt As String = ";"
         ' The leading ";" shifts every field one place, so index n here is index n-1 in
         ' CPSVitale_To_Ini, which splits without it. For example, the doctor's surname is
@@ -874,15 +874,15 @@ redo:
         Dim Listing4() As String = (";" & Vitale_Assure).Split(Rupt)
 
         Dim cert As X509Certificate2
-        Dim tt As New DMTITest.type_TeledeclarerMT
-        Dim donneesCPS As New DMTITest.type_donnees_CPS
+        Dim tt As New DMTV3.type_teledeclarerMT
+        Dim donneesCPS As New DMTV3.type_donnees_CPS
         donneesCPS.niveau = "01.00"
-        Dim porteur As New DMTITest.type_porteur
+        Dim porteur As New DMTV3.type_porteur
         porteur.nomPatronymique = Listing1(6)
         porteur.prenomUsuel = Listing1(7)
-        Dim situationExercice As New DMTITest.type_situationExercice
-        Dim situationFacturation As New DMTITest.type_situationFacturation
-        Dim identifiantFacturation As New DMTITest.type_identifiantType
+        Dim situationExercice As New DMTV3.type_situationExercice
+        Dim situationFacturation As New DMTV3.type_situationFacturation
+        Dim identifiantFacturation As New DMTV3.type_identifiantType
         identifiantFacturation.cle = Listing2(10)
         identifiantFacturation.Value = Listing2(9)
 
@@ -902,50 +902,50 @@ redo:
 
         donneesClient.autorisation = Autorisations
 
-        Dim DVitale As New DMTITest.type_donnees_vitale
-        Dim Dv1 As New DMTITest.type_donnees_vitale
+        Dim DVitale As New DMTV3.type_donnees_vitale
+        Dim Dv1 As New DMTV3.type_donnees_vitale
         Dv1.niveau = "01.00"
 
-        Dim identificationExterne As New DMTITest.type_identification_externe
+        Dim identificationExterne As New DMTV3.type_identification_externe
         ' Left-pads with zeros to 12 characters, and a longer value keeps its last 12. For
         ' example, "12345" becomes "000000012345".
         Dim SN As String = Strings.Right("000000000000" & Listing4(2), 12)
         identificationExterne.numSerie = SN
 
-        Dim SupportDCarte As New DMTITest.type_support_carte
+        Dim SupportDCarte As New DMTV3.type_support_carte
         ' Nature defaults to T for Dv1. A value other than T, R or D keeps that default.
-        SupportDCarte.nature = DMTITest.type_nature.T
-        DVitale.carte = New DMTITest.type_support_carte
+        SupportDCarte.nature = DMTV3.type_nature.T
+        DVitale.carte = New DMTV3.type_support_carte
         Select Case Listing4(1)
             Case "T"
-                SupportDCarte.nature = DMTITest.type_nature.T
-                DVitale.carte.nature = DMTITest.type_nature.T
+                SupportDCarte.nature = DMTV3.type_nature.T
+                DVitale.carte.nature = DMTV3.type_nature.T
             Case "R"
-                SupportDCarte.nature = DMTITest.type_nature.R
-                DVitale.carte.nature = DMTITest.type_nature.R
+                SupportDCarte.nature = DMTV3.type_nature.R
+                DVitale.carte.nature = DMTV3.type_nature.R
             Case "D"
-                SupportDCarte.nature = DMTITest.type_nature.D
-                DVitale.carte.nature = DMTITest.type_nature.D
+                SupportDCarte.nature = DMTV3.type_nature.D
+                DVitale.carte.nature = DMTV3.type_nature.D
         End Select
         DVitale.carte.identificationExterne = identificationExterne
 
         Dv1.carte = SupportDCarte
 
-        Dim Oragnisme As New DMTITest.type_organisme
+        Dim Oragnisme As New DMTV3.type_organisme
         Oragnisme.codeRegime = Listing4(10)
         Oragnisme.codeCaisse = Listing4(11)
         Oragnisme.codeCentre = Listing4(12)
 
-        Dim contratAMO As New DMTITest.type_contratAMO
+        Dim contratAMO As New DMTV3.type_contratAMO
         contratAMO.organismeAMO = Oragnisme
 
-        Dim NirPorteur As New DMTITest.type_NIR
+        Dim NirPorteur As New DMTV3.type_NIR_cle_required
         NirPorteur.Value = Listing4(8)
         NirPorteur.cle = Listing4(9)
         contratAMO.matriculeAssure = NirPorteur
         Dv1.contratAMO = contratAMO
 
-        Dim benef As New DMTITest.type_beneficiaire
+        Dim benef As New DMTV3.type_beneficiaire
         ' "1" is sent as "1"; anything else, including an empty value, is sent as "0".
         If Vitale_Porteur = "1" Then
             benef.porteur = "1"
@@ -953,8 +953,8 @@ redo:
             benef.porteur = "0"
         End If
 
-        Dim Idd As New DMTITest.type_identite
-        Idd.nomDetaille = New DMTITest.type_nomDetaille
+        Dim Idd As New DMTV3.type_identite
+        Idd.nomDetaille = New DMTV3.type_nomDetaille
         If Listing3(2) <> "" Then Idd.nomDetaille.nomFamille = Listing3(2)
         If Listing3(1) <> "" Then Idd.nomDetaille.nomUsuel = Listing3(1)
         If Listing3(3) <> "" Then Idd.nomDetaille.prenom = Listing3(3)
@@ -963,20 +963,20 @@ redo:
         Dim CheckNirCert As String = Strings.Left(Listing3(11), 8)
         CheckNirCert = CheckNirCert.Replace("00000000", "")
         If CheckNirCert <> "" Then
-            Idd.NIRcertifie = New DMTITest.type_NIRcertifie
+            Idd.NIRcertifie = New DMTV3.type_NIRcertifie
             Idd.NIRcertifie.cle = Listing3(10)
             Idd.NIRcertifie.Value = Listing3(9)
             Idd.NIRcertifie.dateCertification = Strings.Left(Listing3(11), 4) & "-" & Mid(Listing3(11), 5, 2) & "-" & Mid(Listing3(11), 7, 2)
             Idd.NIRcertifie.dateCertificationSpecified = True
         End If
 
-        Idd.dateNaissance = New DMTITest.type_naissance
+        Idd.dateNaissance = New DMTV3.type_naissance
         Idd.dateNaissance.Value = Strings.Left(Listing3(12), 4) & "-" & Mid(Listing3(12), 5, 2) & "-" & Mid(Listing3(12), 7, 2)
         Idd.dateNaissance.rang = Listing3(13)
 
         benef.identite = Idd
 
-        DVitale.contratAMO = New DMTITest.type_contratAMO
+        DVitale.contratAMO = New DMTV3.type_contratAMO
         DVitale.contratAMO.organismeAMO = Oragnisme
 
         Dv1.beneficiaire = benef
@@ -984,7 +984,7 @@ redo:
         tt.donneesVitale = Dv1
         tt.donneesCPS = donneesCPS
 
-        Dim TBdMT As New System.Xml.Serialization.XmlSerializer(GetType(DMTITest.type_TeledeclarerMT))
+        Dim TBdMT As New System.Xml.Serialization.XmlSerializer(GetType(DMTV3.type_teledeclarerMT))
         ' Overwritten on every call; all three request builders write to this same file name.
         Dim DMTOut As New System.IO.FileStream(AppPath & "\demandemt2.xml", System.IO.FileMode.Create)
         TBdMT.Serialize(DMTOut, tt)
@@ -1006,13 +1006,13 @@ redo:
         ' Dv1 travels inside the request body tt, while DVitale, with the card serial, is attached
         ' to the client object.
         RetcpsAJC_DMT.donneesVitale = DVitale
-        Dim ReponseMT As DMTITest.type_TeledeclarerMTResponse
+        Dim ReponseMT As DMTV3.type_teledeclarerMTResponse
         Try
 
             ' Only SoapException and WebException are caught. Any other failure, including one
             ' while writing the response file or the PDF, propagates to the caller.
             ReponseMT = RetcpsAJC_DMT.CallTeledeclarerMT(tt)
-            Dim M As New System.Xml.Serialization.XmlSerializer(GetType(DMTITest.type_TeledeclarerMTResponse))
+            Dim M As New System.Xml.Serialization.XmlSerializer(GetType(DMTV3.type_teledeclarerMTResponse))
             Dim FF As New System.IO.FileStream(AppPath & "\reponsedmt2.xml", System.IO.FileMode.Create)
             M.Serialize(FF, ReponseMT)
             FF.Dispose()

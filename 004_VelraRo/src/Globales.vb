@@ -82,13 +82,13 @@ Module Globales
     Public PasDeCarteVitale As Boolean = False
     Public DateReponseTLS As String = ""
 
-    Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As Net.Security.SslPolicyErrors) As Boolean
+    Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As Net.Security.SslPolicyErrors) As Boolean
         ' n'accepter que les certificats SSL valides
         Return sslPolicyErrors = Net.Security.SslPolicyErrors.None
     End Function
 
     Public Function passwordEncryptSHA(password As String) As String
-        Dim SHA As New Security.Cryptography.SHA1CryptoServiceProvider
+        Dim SHA As New System.Security.Cryptography.SHA1CryptoServiceProvider
         Dim asciibytes() As Byte = System.Text.Encoding.ASCII.GetBytes(password)
         asciibytes = SHA.ComputeHash(asciibytes)
         Dim ssPassword As String = ""

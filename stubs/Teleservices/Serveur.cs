@@ -413,6 +413,22 @@ namespace Teleservices
                     && (traits.NomNaissance == null || string.Equals(a.NomFamille, traits.NomNaissance, StringComparison.OrdinalIgnoreCase))
                     && (traits.LieuNaissance == null || a.LieuNaissance == traits.LieuNaissance));
             }
+            else if (corps.Name.LocalName == "INSVERIF")
+            {
+                INSI.IdentiteAVerifier identite = Lire<INSI.IdentiteAVerifier>(corps);
+                if (identite.IdIndividu?.NumIdentifiant == null || identite.TIQ == null)
+                    throw new Faute("INSI_03", "INS et traits d'identité obligatoires");
+                Assure a = assures.FirstOrDefault(x => x.NIR == identite.IdIndividu.NumIdentifiant && x.Cle == identite.IdIndividu.Cle);
+                bool concordants = a != null && string.Equals(a.NomFamille, identite.TIQ.NomNaissance, StringComparison.OrdinalIgnoreCase)
+                    && string.Equals(a.Prenom, identite.TIQ.Prenom, StringComparison.OrdinalIgnoreCase)
+                    && a.Sexe == identite.TIQ.Sexe && a.DateNaissance == Iso(identite.TIQ.DateNaissance);
+                return Ecrire("Resultat", new INSI.Resultat
+                {
+                    CR = a == null ? new INSI.CompteRendu { CodeCR = "01", LibelleCR = "INS inconnu" }
+                        : concordants ? new INSI.CompteRendu { CodeCR = "00", LibelleCR = "Identité vérifiée" }
+                        : new INSI.CompteRendu { CodeCR = "02", LibelleCR = "Traits d'identité non concordants" }
+                });
+            }
             else
             {
                 INSI.Beneficiaire b = Lire<INSI.Beneficiaire>(corps);

@@ -383,6 +383,9 @@ namespace WelnoVik.ServiceDMT {
         [XmlEnum("T")] reader,
         [XmlEnum("R")] Desk,
         [XmlEnum("D")] Disquette,
+        [XmlEnum("T")] T = reader,
+        [XmlEnum("R")] R = Desk,
+        [XmlEnum("D")] D = Disquette,
     }
 
     [XmlType(Namespace="http://www.sesam-vitale.fr/XMLschemas/Vitale")]

@@ -179,6 +179,22 @@ namespace WelnoVik.ServiceINSI {
         [MessageBodyMember(Namespace="http://www.cnamts.fr/ServiceIdentiteNational", Order=0)] public Beneficiaire RECVITALE;
     }
 
+    [XmlType(Namespace="http://www.cnamts.fr/ServiceIdentiteNational")]
+    public partial class IdentiteAVerifier {
+        public Matricule IdIndividu { get; set; }
+        public string OID { get; set; }
+        public TraitsDIdentite TIQ { get; set; }
+    }
+
+    [MessageContract(IsWrapped=false)]
+    public partial class verifierIns {
+        [MessageHeader(Name="Security", Namespace="http://docs.oasis-open.org/wss/2004/01/oasis-200401-wss-wssecurity-secext-1.0.xsd")] public AssertionType[] Security;
+        [MessageHeader(Namespace="urn:siram:lps:ctxlps")] public ContexteLPS ContexteLPS;
+        [MessageHeader(Namespace="http://www.w3.org/2005/08/addressing")] public AttributedURIType MessageID;
+        [MessageHeader(Namespace="urn:siram:bam:ctxbam")] public ContexteBAM ContexteBAM;
+        [MessageBodyMember(Namespace="http://www.cnamts.fr/ServiceIdentiteNational", Order=0)] public IdentiteAVerifier INSVERIF;
+    }
+
     [MessageContract(IsWrapped=false)]
     public partial class rechercherInsResponse {
         [MessageBodyMember(Namespace="http://www.cnamts.fr/ServiceIdentiteNational", Order=0)] public Resultat Resultat;
@@ -195,6 +211,11 @@ namespace WelnoVik.ServiceINSI {
         [XmlSerializerFormat(SupportFaults=true)]
         [FaultContract(typeof(System.Xml.XmlElement))]
         rechercherInsResponse rechercherInsAvecCarteVitale(rechercherInsAvecCarteVitale request);
+
+        [OperationContract(Action="http://www.cnamts.fr/ServiceIdentiteNational/verifierIns", ReplyAction="*")]
+        [XmlSerializerFormat(SupportFaults=true)]
+        [FaultContract(typeof(System.Xml.XmlElement))]
+        rechercherInsResponse verifierIns(verifierIns request);
 
     }
 
@@ -232,6 +253,20 @@ namespace WelnoVik.ServiceINSI {
             inValue.ContexteBAM = ContexteBAM;
             inValue.RECVITALE = beneficiaire;
             return ((CIRService)(this)).rechercherInsAvecCarteVitale(inValue).Resultat;
+        }
+
+        rechercherInsResponse CIRService.verifierIns(verifierIns request) {
+            return base.Channel.verifierIns(request);
+        }
+
+        public Resultat verifierIns(AssertionType[] Security, ContexteLPS ContexteLPS, AttributedURIType MessageID, ContexteBAM ContexteBAM, IdentiteAVerifier identite) {
+            verifierIns inValue = new verifierIns();
+            inValue.Security = Security;
+            inValue.ContexteLPS = ContexteLPS;
+            inValue.MessageID = MessageID;
+            inValue.ContexteBAM = ContexteBAM;
+            inValue.INSVERIF = identite;
+            return ((CIRService)(this)).verifierIns(inValue).Resultat;
         }
     }
 }

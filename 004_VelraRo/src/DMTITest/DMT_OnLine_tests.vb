@@ -1,3 +1,5 @@
+Imports VelraRo.DMTV3
+
 Namespace DMTITest
 
     ''' <summary>

@@ -5,6 +5,7 @@ Imports System.ComponentModel
 Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
+Imports VelraRo.DMTV3
 
 Namespace DMTV3
 
@@ -420,7 +421,7 @@ Namespace HRITest
     Public Class HistoriqueRemboursement
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
 
-        Private donneesClientField As type_donneesClient
+        Private donneesClientField As DMTITest.type_donneesClient
 
         Private donneesVitaleField As type_donnees_vitale
 
@@ -449,11 +450,11 @@ Namespace HRITest
             End If
         End Sub
 
-        Public Property donneesClient() As type_donneesClient
+        Public Property donneesClient() As DMTITest.type_donneesClient
             Get
                 Return Me.donneesClientField
             End Get
-            Set(value As type_donneesClient)
+            Set(value As DMTITest.type_donneesClient)
                 Me.donneesClientField = value
             End Set
         End Property

@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 
+Imports VelraRo.DMTV3
 Namespace HRITest
 ''' <remarks/>
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.81.0"),  _

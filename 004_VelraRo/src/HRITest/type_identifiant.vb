@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 
+Imports VelraRo.DMTV3
 Namespace HRITest
 ''' <remarks/>
 <System.Xml.Serialization.XmlIncludeAttribute(GetType(type_identifiantNational)),  _
