@@ -555,6 +555,7 @@ Public Class Form1
         ' Every request and response path is built from SVJob.AppPath, so this must run before any
         ' button is used. Load fires before the form is shown.
         SVJob.AppPath = Application.StartupPath
+        Globales.AppIni = SVJob.AppPath & "\Cerfacil.ini"
         SVJob.FichierMotif = SVJob.AppPath & "\listemotifs.xml"
         SVJob.FichierDuree = SVJob.AppPath & "\listedurees.xml"
     End Sub

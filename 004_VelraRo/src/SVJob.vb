@@ -601,7 +601,7 @@ Module SVJob
         DateLecture = Right(DtConsult, 4) & Mid(DtConsult, 4, 2) & Left(DtConsult, 2) & vbNullChar
         Do
             Retour = GIEAPI.SGD_ReserverSession(5000, GIEAPI.LaSession140)
-            CodeErreur = GIEAPI.SIS_LireDroitsVitale(Cps, Lect, ZoneRetour, DateLecture, GIEAPI.LaSession140)
+            CodeErreur = GIEAPI.SIS_LireDroitsVitale(Cps, Lect, CodePorteur, DateLecture, GIEAPI.LaSession140)
             NomFonction = "LireDroitsVitale : "
             Select Case CodeErreur
                 Case 0

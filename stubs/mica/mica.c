@@ -6,7 +6,8 @@
  * relative to the current directory). "cps.txt" is the CPS card in the reader, "vitale.txt" the
  * Vitale card; a missing file is a card absent. The format is documented in stubs/cartes/README.
  * Only the lines KEY=VALUE are read here: SERIE (card serial), PIN (holder code, CPS only), and
- * every other key is copied into the assertion as an attribute.
+ * every other key but the GROUPEn lines of the SESAM-Vitale stand-in is copied into the
+ * assertion as an attribute.
  * Return codes: 0 success, 0xA000 CPS absent, 0xA001 Vitale absent, 0xA002 wrong PIN,
  * 0xA003 PIN not given, 0xA004 no assertion to fetch, 0xA005 buffer too small.
  */
@@ -112,7 +113,7 @@ static char *construire(const char *type, const carte_t *cps, const carte_t *suj
     ajouter(&buf, &lg, "</saml2:NameID></saml2:Subject><saml2:AttributeStatement>", 0);
     attribut(&buf, &lg, "typeCarte", type);
     for (int i = 0; i < sujet->nb; i++)
-        if (strcmp(sujet->l[i].cle, "PIN") != 0)
+        if (strcmp(sujet->l[i].cle, "PIN") != 0 && strncmp(sujet->l[i].cle, "GROUPE", 6) != 0)
             attribut(&buf, &lg, sujet->l[i].cle, sujet->l[i].valeur);
     for (int i = 0; i < nb && attrs; i++) {
         char nom[TAILLE_ATTR + 1], val[TAILLE_ATTR + 1];
