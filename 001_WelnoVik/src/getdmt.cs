@@ -396,9 +396,9 @@ namespace WelnoVik
 		}
 
         /// <summary>
-        /// Returns "value;Identique;" when the certificate CN equals numseriecps and
-        /// "value;Present;" otherwise. It returns ";Absent;" on any exception, including an empty
-        /// card list.
+        /// Returns "value;Identique;" when the certificate CN equals numseriecps, "value;Present;"
+        /// when numseriecps is empty and "value;Different;" for another card. It returns
+        /// ";Absent;" on any exception, including an empty card list.
         /// </summary>
         public static string verifcps(string numseriecps)
         {
@@ -439,7 +439,7 @@ namespace WelnoVik
                     return carstock + ";Present;";
 
 
-                return carstock + ";Present;";
+                return carstock + ";Different;";
             }
             catch (Exception e){
                 return ";Absent;";
@@ -483,8 +483,9 @@ namespace WelnoVik
             var VitaleList = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
 
             // Example: when the card serial is "X" and numserie is "Y", State becomes Different.
-            // An empty card serial leaves State as read. No try here, so an empty Vitale list
-            // throws to the caller.
+            // An empty card serial leaves State as read; no card in the reader gives ";Absent;".
+            if (VitaleList.Count == 0)
+                return ";Absent;";
             if ((VitaleList[0].Serial.Length != 0) && (numserie != VitaleList[0].Serial))
                 VitaleList[0].State = CarteVitaleState.Different;
 

@@ -1644,11 +1644,12 @@ redo:
     ''' <summary>
     ''' The handshake runs through the INI. It writes the title and FICHIER=OFF, calls the host
     ''' procedure at SubCallBack, then reads the INI until the host writes another value, which is
-    ''' returned as the output path. This blocks the UI thread, and if the host never writes
-    ''' FICHIER, the call never returns.
+    ''' returned as the output path. This blocks the UI thread until the host writes FICHIER;
+    ''' without a host procedure (SubCallBack 0) the output is MTOUT.PDF.
     ''' </summary>
     Function GetCallbackPDF(ByVal Titre As String) As String
         Dim Res As String = "OFF"
+        If SubCallBack = 0 Then Return "MTOUT.PDF"
         Ecrire_Ini("RESULTAT", "TITRE", Titre, AppIni)
         Ecrire_Ini("RESULTAT", "FICHIER", Res, AppIni)
         Dim X As Long = CallWindowProc(SubCallBack, 1, 2, 3, 4)

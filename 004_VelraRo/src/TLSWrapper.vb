@@ -94,6 +94,14 @@ Public Class TLSWrapper
         Ecran.ShowDialog()
     End Sub
 
+    ''' <summary>Opens the attending doctor declaration screen; CallBack is the host's window procedure (0: none).</summary>
+    Public Sub DemanderMT(ByVal CPSBLOC1 As String, ByVal CPSBLOC2 As String, ByVal BLOC101 As String, ByVal B104 As String, ByVal Porteur As String, ByVal CallBack As Long)
+        Initialiser(CPSBLOC1, CPSBLOC2, BLOC101, B104, Porteur)
+        Dim Ecran As New FormMT
+        Ecran.SubCallBack = CallBack
+        Ecran.ShowDialog()
+    End Sub
+
     ''' <summary>
     ''' Asks the long-term illness (ALD) service for the patient of the Vitale blocks, writes the
     ''' answer to FichierReponse and, when Affichage is not 0, shows the list. Returns the call's

@@ -3,6 +3,7 @@
 // server on this machine, one path per service (/adr, /ald, /aat, /dmt, /insi), answering from the
 // request and the small data set of donnees/. Every request must carry the CPS assertion that the
 // TLSi library puts in its WS-Security header; without it the answer is a SOAP fault.
+// /licence stands in for the software maker's licence service: it refuses every request.
 // Start: mono Teleservices.exe [http://127.0.0.1:8090/] [data folder]
 using System;
 using System.Collections.Generic;
@@ -82,6 +83,11 @@ namespace Teleservices
             int statut = 200;
             try
             {
+                if (contexte.Request.Url.AbsolutePath.Trim('/').ToLowerInvariant() == "licence")
+                {
+                    reponse = Licence(corps);
+                    goto Repondre;
+                }
                 XElement cps = Assertion(entetes, "CPS");
                 if (cps == null)
                     throw new Faute("ASSERTION", "Assertion CPS absente de l'en-tête de sécurité");
@@ -111,6 +117,7 @@ namespace Teleservices
                         new XElement(Soap + "Reason", new XElement(Soap + "Text", new XAttribute(XNamespace.Xml + "lang", "fr"), f.Message)),
                         new XElement(Soap + "Detail", detail));
             }
+            Repondre:
             var enveloppe = new XDocument(new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "s", Soap), new XElement(Soap + "Body", reponse)));
             byte[] octets = new UTF8Encoding(false).GetBytes(enveloppe.ToString(SaveOptions.DisableFormatting));
             contexte.Response.StatusCode = statut;
@@ -189,6 +196,16 @@ namespace Teleservices
             if (DateTime.TryParseExact(date, new[] { "yyyy-MM-dd", "yyyyMMdd", "dd/MM/yyyy" }, Inv, DateTimeStyles.None, out d))
                 return d.ToString("yyyy-MM-dd");
             throw new Faute("DATE", "Date invalide : " + date);
+        }
+
+        // ---------- licence service: always refuses ----------
+
+        static XElement Licence(XElement corps)
+        {
+            XNamespace ns = corps.Name.Namespace;
+            string demande = corps.Elements().FirstOrDefault()?.Value ?? "";
+            return new XElement(ns + (corps.Name.LocalName + "Response"),
+                new XElement(ns + (corps.Name.LocalName + "Result"), "NOK;Licence refusée pour " + demande.Replace(';', ' ').Trim() + ";"));
         }
 
         // ---------- ADR: rights ----------

@@ -37,15 +37,18 @@ namespace WelnoVik.Tests
         {
             Assert.Equal("CPS001;Identique;", GetDMT.verifcps("CPS001"));
             Assert.Equal("CPS001;Present;", GetDMT.verifcps(""));
+            Assert.Equal("CPS001;Different;", GetDMT.verifcps("CPS999"));
             cartes.Retirer("cps.txt");
             Assert.Equal(";Absent;", GetDMT.verifcps("CPS001"));
         }
 
         [Fact]
-        public void VerifVitale_AutreCarteDifferente()
+        public void VerifVitale_AutreCarteDifferente_SansCarteAbsente()
         {
             Assert.Equal("VIT001;Present;", GetDMT.verifvitale("VIT001"));
             Assert.Equal("VIT001;Different;", GetDMT.verifvitale("VIT999"));
+            cartes.Retirer("vitale.txt");
+            Assert.Equal(";Absent;", GetDMT.verifvitale("VIT001"));
         }
 
         [Fact]
