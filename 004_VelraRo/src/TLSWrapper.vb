@@ -75,15 +75,23 @@ Public Class TLSWrapper
         Return Ecran.FichierRetour
     End Function
 
-    ''' <summary>Shows a rights (ADR) answer file; returns the HTML page shown.</summary>
+    ''' <summary>
+    ''' Shows a rights (ADR) answer file and returns the HTML page shown; with no file, opens the
+    ''' rights request screen and returns its exchange file. A file that can't be read gives
+    ''' "NOK;reason;".
+    ''' </summary>
     Public Function VoirADR(ByVal Fichier As String) As String
         If SVJob.AppPath = "" Then SVJob.AppPath = Application.StartupPath
         Dim Ecran As New ADR_VIEW
         Ecran.FichierEntree = Fichier
         Ecran.FichierRetour = SVJob.AppPath & "\retouradr.txt"
-        Ecran.ADR_VOIR()
+        Try
+            If Fichier <> "" Then Ecran.ADR_VOIR()
+        Catch ex As Exception
+            Return "NOK;" & ex.Message & ";"
+        End Try
         Ecran.ShowDialog()
-        Return SVJob.AppPath & "\adr.html"
+        Return If(Fichier <> "", SVJob.AppPath & "\adr.html", Ecran.FichierRetour)
     End Function
 
     ''' <summary>Opens the sick-leave notice screen; CallBack is the host's window procedure (0: none).</summary>
@@ -163,6 +171,7 @@ Public Class TLSWrapper
         Ecran.LabelOrg.Text = Assure(10) & " " & Assure(11) & " " & Assure(12)
         Ecran.LabelCodeCR.Text = Reponse.response.CodeRetour
         Ecran.LabelLibelleCR.Text = Reponse.response.LibelleRetour
+        Ecran.Affiche_Ald()
         If Affichage <> 0 Then Ecran.ShowDialog()
         Return Retour
     End Function

@@ -115,7 +115,7 @@ namespace WelnoVik.ServiceAATv2 {
         public string Libelle { get; set; }
         public string Codification { get; set; }
         public bool NecessitePrecision { get; set; }
-        [XmlElement("ListeSousMotifs")] public MotifUnique[] ListeSousMotifs { get; set; }
+        [XmlArray("ListeSousMotifs")] [XmlArrayItem("MotifUnique")] public MotifUnique[] ListeSousMotifs { get; set; }
     }
 
     [XmlType(Namespace="http://www.cnamts.fr/CertificatMedical")]
