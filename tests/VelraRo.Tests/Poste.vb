@@ -1,0 +1,94 @@
+Imports System.Diagnostics
+Imports System.Net.Sockets
+Imports System.Threading
+Imports System.Windows.Forms
+Imports VelraRo
+
+''' <summary>Starts the teleservices stand-in when nothing listens on its port, and stops it at the end.</summary>
+Public Class ServeurTeleservices
+    Implements IDisposable
+
+    ReadOnly serveur As Process
+
+    Public Sub New()
+        If Ecoute() Then Return
+        serveur = Process.Start(New ProcessStartInfo("mono", "Teleservices.exe http://127.0.0.1:8090/") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
+        For i = 1 To 100
+            If Ecoute() Then Exit For
+            Thread.Sleep(100)
+        Next
+    End Sub
+
+    Shared Function Ecoute() As Boolean
+        Try
+            Using New TcpClient("127.0.0.1", 8090)
+                Return True
+            End Using
+        Catch ex As SocketException
+            Return False
+        End Try
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If serveur IsNot Nothing AndAlso Not serveur.HasExited Then serveur.Kill()
+    End Sub
+End Class
+
+<CollectionDefinition("Teleservices")>
+Public Class TeleservicesCollection
+    Implements ICollectionFixture(Of ServeurTeleservices)
+End Class
+
+''' <summary>
+''' The cards of the screens: the test-card folder copied for the test, the card blocks the CPS login
+''' and the Vitale reading give, and the message boxes the screens show answered (OK) and recorded.
+''' </summary>
+Public Class Poste
+    Implements IDisposable
+
+    Public Const CPS1 = "0;8;10001234567;8;22;LEGRAND;Sophie;"
+    Public Const CPS2 = "1;0;1;31;4;751234567;8;CABINET DR LEGRAND;75123456;7;;;1;01;24;00;0;0;0;1;1;"
+    Public Const ASSURE = "0;1234567890;20301231;;;;1;1850575123456;12;01;751;0001;10;;;DUPONT;Jean;"
+    Public Const BENEF = "DUPONT;DUPONT;Jean;12 RUE DES LILAS;;;75011 PARIS;;1850575123456;12;20150101;19850515;1;00;;;;;"
+
+    Public ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "poste-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Messages As New List(Of String)
+    WithEvents Repondeur As New System.Windows.Forms.Timer With {.Interval = 200}
+
+    Public Sub New()
+        Directory.CreateDirectory(Dossier)
+        Dim racine = AppDomain.CurrentDomain.BaseDirectory
+        While Not Directory.Exists(Path.Combine(racine, "stubs", "cartes"))
+            racine = Path.GetDirectoryName(racine)
+        End While
+        For Each carte In {"cps.txt", "vitale.txt"}
+            File.Copy(Path.Combine(racine, "stubs", "cartes", carte), Path.Combine(Dossier, carte))
+        Next
+        Environment.SetEnvironmentVariable("CARTES_TEST", Dossier)
+        Environment.SetEnvironmentVariable("CODE_PORTEUR_CPS", "1234")
+        SVJob.AppPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+        Globales.AppIni = Path.Combine(Dossier, "Cerfacil.ini")
+        SVJob.CPS_B1 = CPS1
+        SVJob.CPS_B2 = CPS2
+        SVJob.Vitale_Assure = ASSURE
+        SVJob.Vitale_Beneficiaire = BENEF
+        SVJob.Vitale_Porteur = "1"
+        Call New TLSWrapper().ControlerCartesInitiales()
+        Repondeur.Start()
+    End Sub
+
+    Sub Repondre(sender As Object, e As EventArgs) Handles Repondeur.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                ' Mono's message box keeps its text in a private field.
+                Messages.Add(f.Text & " : " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Repondeur.Stop()
+        Directory.Delete(Dossier, True)
+    End Sub
+End Class
