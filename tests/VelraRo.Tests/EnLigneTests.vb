@@ -66,4 +66,17 @@ Public Class EnLigneTests
         Assert.Contains("0012345678;Present;", File.ReadAllText(trace))
     End Sub
 
+    <Fact>
+    Sub MT_LaDeclarationEnvoyeeDonneLAccuseEtLeCerfaSeRemplit()
+        Dim ecran As New FormMT
+        File.Delete(Path.Combine(SVJob.AppPath, "MT_AR.PDF"))
+
+        Assert.Equal("OK", ecran.Demande_MTV3Ex("0751234567"))
+        Assert.True(File.Exists(Path.Combine(SVJob.AppPath, "MT_AR.PDF")))
+
+        Dim valeurs = Path.Combine(dossier, "mt.txt")
+        File.WriteAllText(valeurs, "nom;DUPONT" & vbLf & "prénom;Jean" & vbLf)
+        ecran.PDF_Remplir(Path.Combine(SVJob.AppPath, "Data", "MT.PDF"), Path.Combine(dossier, "mt.pdf"), valeurs)
+        Assert.True(New FileInfo(Path.Combine(dossier, "mt.pdf")).Length > 0)
+    End Sub
 End Class
