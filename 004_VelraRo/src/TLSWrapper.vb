@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Security.Cryptography.Pkcs
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Xml
 Imports System.Xml.Serialization
@@ -282,9 +281,11 @@ Public Class TLSWrapper
         Try
             Dim Certificat As X509Certificate2 = New WelnoVik.GetRapport().GetCESIorAMX_Certificate(Mail)
             If Certificat Is Nothing Then Return "NOK;Certificat introuvable pour " & Mail & ";"
-            Dim Enveloppe As New EnvelopedCms(New ContentInfo(File.ReadAllBytes(Fichier)))
-            Enveloppe.Encrypt(New CmsRecipient(Certificat))
-            File.WriteAllBytes(Fichier & ".p7m", Enveloppe.Encode())
+            ' BouncyCastle (with MimeKit): Mono's EnvelopedCms wraps the content once more than CMS readers expect.
+            Dim Generateur As New Org.BouncyCastle.Cms.CmsEnvelopedDataGenerator()
+            Generateur.AddKeyTransRecipient(Org.BouncyCastle.Security.DotNetUtilities.FromX509Certificate(Certificat))
+            Dim Enveloppe = Generateur.Generate(New Org.BouncyCastle.Cms.CmsProcessableByteArray(File.ReadAllBytes(Fichier)), Org.BouncyCastle.Cms.CmsEnvelopedGenerator.Aes256Cbc)
+            File.WriteAllBytes(Fichier & ".p7m", Enveloppe.GetEncoded())
             Return "OK;" & Fichier & ".p7m;"
         Catch ex As Exception
             Return "NOK;" & ex.Message & ";"
