@@ -8,16 +8,7 @@ Public Class CartesTests
     ReadOnly dossier As String = Path.Combine(Path.GetTempPath(), "cartes-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
-        Directory.CreateDirectory(dossier)
-        Dim source = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(source, "stubs", "cartes"))
-            source = Path.GetDirectoryName(source)
-        End While
-        For Each carte In {"cps.txt", "vitale.txt"}
-            File.Copy(Path.Combine(source, "stubs", "cartes", carte), Path.Combine(dossier, carte))
-        Next
-        Environment.SetEnvironmentVariable("CARTES_TEST", dossier)
-        Environment.SetEnvironmentVariable("CODE_PORTEUR_CPS", "1234")
+        Poste.PreparerCartes(dossier)
         Globales.AppIni = Path.Combine(dossier, "Cerfacil.ini")
     End Sub
 

@@ -10,13 +10,7 @@ Public Class ChiffrementTests
 
     Public Sub New()
         Directory.CreateDirectory(dossier)
-        Dim racine = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(racine, "stubs", "ldap", "start"))
-            racine = Path.GetDirectoryName(racine)
-        End While
-        Using demarrage = Process.Start(New ProcessStartInfo("bash", Path.Combine(racine, "stubs", "ldap", "start")) With {.UseShellExecute = False})
-            demarrage.WaitForExit()
-        End Using
+        Poste.Demarrer("ldap")
         Globales.AppIni = Path.Combine(dossier, "Cerfacil.ini")
     End Sub
 

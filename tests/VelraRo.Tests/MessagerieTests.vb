@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports VelraRo
 
 ''' <summary>Mail sent and read back through the mail stand-ins (stubs/mail: SMTP 587/465, IMAP 993).</summary>
@@ -10,13 +9,7 @@ Public Class MessagerieTests
 
     Public Sub New()
         Directory.CreateDirectory(dossier)
-        Dim racine = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(racine, "stubs", "mail", "start"))
-            racine = Path.GetDirectoryName(racine)
-        End While
-        Using demarrage = Process.Start(New ProcessStartInfo("bash", Path.Combine(racine, "stubs", "mail", "start")) With {.UseShellExecute = False})
-            demarrage.WaitForExit()
-        End Using
+        Poste.Demarrer("mail")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -56,16 +56,7 @@ Public Class Poste
     WithEvents Repondeur As New System.Windows.Forms.Timer With {.Interval = 200}
 
     Public Sub New()
-        Directory.CreateDirectory(Dossier)
-        Dim racine = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(racine, "stubs", "cartes"))
-            racine = Path.GetDirectoryName(racine)
-        End While
-        For Each carte In {"cps.txt", "vitale.txt"}
-            File.Copy(Path.Combine(racine, "stubs", "cartes", carte), Path.Combine(Dossier, carte))
-        Next
-        Environment.SetEnvironmentVariable("CARTES_TEST", Dossier)
-        Environment.SetEnvironmentVariable("CODE_PORTEUR_CPS", "1234")
+        PreparerCartes(Dossier)
         SVJob.AppPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
         Globales.AppIni = Path.Combine(Dossier, "Cerfacil.ini")
         SVJob.CPS_B1 = CPS1
@@ -75,6 +66,32 @@ Public Class Poste
         SVJob.Vitale_Porteur = "1"
         Call New TLSWrapper().ControlerCartesInitiales()
         Repondeur.Start()
+    End Sub
+
+    ''' <summary>The repository's folder, found above the test's output folder.</summary>
+    Shared Function Racine() As String
+        Dim dossier = AppDomain.CurrentDomain.BaseDirectory
+        While Not File.Exists(Path.Combine(dossier, "stubs", "start"))
+            dossier = Path.GetDirectoryName(dossier)
+        End While
+        Return dossier
+    End Function
+
+    ''' <summary>Runs the start script of the stand-in stubs/standIn and waits for it.</summary>
+    Shared Sub Demarrer(standIn As String)
+        Using demarrage = Process.Start(New ProcessStartInfo("bash", Path.Combine(Racine(), "stubs", standIn, "start")) With {.UseShellExecute = False})
+            demarrage.WaitForExit()
+        End Using
+    End Sub
+
+    ''' <summary>Creates dossier with a copy of the test cards, and points the card stand-ins at it (holder code 1234).</summary>
+    Shared Sub PreparerCartes(dossier As String)
+        Directory.CreateDirectory(dossier)
+        For Each carte In {"cps.txt", "vitale.txt"}
+            File.Copy(Path.Combine(Racine(), "stubs", "cartes", carte), Path.Combine(dossier, carte))
+        Next
+        Environment.SetEnvironmentVariable("CARTES_TEST", dossier)
+        Environment.SetEnvironmentVariable("CODE_PORTEUR_CPS", "1234")
     End Sub
 
     Sub Repondre(sender As Object, e As EventArgs) Handles Repondeur.Tick

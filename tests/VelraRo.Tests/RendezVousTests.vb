@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Windows.Forms
 Imports VelraRo
 
@@ -9,13 +8,7 @@ Public Class RendezVousTests
     ReadOnly poste As New Poste
 
     Public Sub New()
-        Dim racine = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(racine, "stubs", "rdv", "start"))
-            racine = Path.GetDirectoryName(racine)
-        End While
-        Using demarrage = Process.Start(New ProcessStartInfo("bash", Path.Combine(racine, "stubs", "rdv", "start")) With {.UseShellExecute = False})
-            demarrage.WaitForExit()
-        End Using
+        Poste.Demarrer("rdv")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
