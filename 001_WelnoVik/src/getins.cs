@@ -310,13 +310,13 @@ namespace WelnoVik
             factory.avecSignatureVitale = false;
             cir.Endpoint.Behaviors.Add(new AssertionMessageInspector(factory));
 
-            var champs = traits.Split(';');
-            var identite = new IdentiteAVerifier();
-            identite.IdIndividu = new Matricule { NumIdentifiant = champs[0], Cle = champs[1] };
-            identite.OID = champs[2];
-            identite.TIQ = new TraitsDIdentite { NomNaissance = champs[3], Prenom = champs[4], Sexe = champs[5], DateNaissance = champs[6], LieuNaissance = champs[7] };
             try
             {
+                var champs = traits.Split(';');
+                var identite = new IdentiteAVerifier();
+                identite.IdIndividu = new Matricule { NumIdentifiant = champs[0], Cle = champs[1] };
+                identite.OID = champs[2];
+                identite.TIQ = new TraitsDIdentite { NomNaissance = champs[3], Prenom = champs[4], Sexe = champs[5], DateNaissance = champs[6], LieuNaissance = champs[7] };
                 Resultat resultat = cir.verifierIns(new AssertionType[1], ctxlps, messageid, ctxbam, identite);
                 using (var fichier = new FileStream(fichierreponse, FileMode.Create))
                     new XmlSerializer(typeof(Resultat)).Serialize(fichier, resultat);

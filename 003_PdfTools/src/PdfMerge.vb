@@ -416,7 +416,7 @@ Public Class PdfMerge
             Next i
         Next file
         pdfMerged.Close()
-        Return bos.GetBuffer()
+        Return bos.ToArray()
     End Function
 
     Public Sub CreateTable(ByVal doc As Document)

@@ -71,9 +71,10 @@ Partial Public Class FormAAT
 
 
         Fichier = New PdfReader(InputFile)
-        ' FileMode.Create overwrites any existing output file. The stream stays open until
-        ' MyPDF.Close.
-        MyPDF = New PdfStamper(Fichier, New System.IO.FileStream(OutputFile, System.IO.FileMode.Create))
+        ' FileMode.Create overwrites any existing output file. The stream is closed after
+        ' MyPDF.Close, which leaves it open.
+        Dim Sortie As New System.IO.FileStream(OutputFile, System.IO.FileMode.Create)
+        MyPDF = New PdfStamper(Fichier, Sortie)
         Champ = MyPDF.AcroFields
 
         ' SetField returns False and writes nothing when the template has no field of that name,
@@ -280,9 +281,10 @@ Partial Public Class FormAAT
 
         'FERMER FICHIER
         MyPDF.FormFlattening = True
-        ' FormFlattening must be set before Close, which writes the output, turns the fields into
-        ' static content and closes the file stream.
+        ' FormFlattening must be set before Close, which writes the output and turns the fields
+        ' into static content.
         MyPDF.Close()
+        Sortie.Close()
     End Sub
     'FIN PROCEDURE DE REMPLISSAGE DE L'AAT
 

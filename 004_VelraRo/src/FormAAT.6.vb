@@ -435,7 +435,12 @@ Partial Public Class FormAAT
                 ' releases the handle; it does not wait for that program or stop it.
                 p = New Process
                 p.StartInfo.FileName = Docname
-                p.Start()
+                Try
+                    p.Start()
+                Catch ex As System.ComponentModel.Win32Exception
+                    ' Mono's shell execute runs the document as a program: the desktop's viewer opens it.
+                    p = Process.Start("xdg-open", """" & Docname & """")
+                End Try
                 p.Close()
 
                 ' The form closes only after a successful transmission and printout. On failure it

@@ -359,7 +359,8 @@ Public Class FormMT
         Dim Listing4() As String = (";" & Vitale_Assure).Split(Rupt)
         Dim doc As Document = New Document()
         Dim m As New MemoryStream()
-        Dim writer As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New FileStream(afile, FileMode.Create))
+        Dim Sortie As New FileStream(afile, FileMode.Create)
+        Dim writer As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, Sortie)
         doc.Open()
         Dim monParagraphe As New Paragraph("ACCUSÉ DE RÉCEPTION DE TRANSMISSION")
         monParagraphe.Alignment = Element.ALIGN_CENTER
@@ -442,6 +443,7 @@ Public Class FormMT
         doc.Add(table)
 
         doc.Close()
+        Sortie.Close()
 
     End Sub
 
@@ -827,7 +829,8 @@ redo:
         Dim stamper As PdfStamper
         Dim fields As AcroFields
         reader = New PdfReader(PdfIn)
-        stamper = New PdfStamper(reader, New FileStream(PdfOut, FileMode.Create))
+        Dim Sortie As New FileStream(PdfOut, FileMode.Create)
+        stamper = New PdfStamper(reader, Sortie)
         fields = stamper.AcroFields
         If FichierTexte <> "" Then
             Dim FichierTexteLigne As String
@@ -860,6 +863,7 @@ redo:
         stamper.FormFlattening = True
 
         stamper.Close()
+        Sortie.Close()
     End Sub
     ''' <summary>
     ''' Builds and sends the declaration through DMTITest and writes MT_AR.PDF on success. Returns

@@ -75,22 +75,33 @@ Public Class TLSWrapper
     End Function
 
     ''' <summary>
-    ''' Shows a rights (ADR) answer file and returns the HTML page shown; with no file, opens the
-    ''' rights request screen and returns its exchange file. A file that can't be read gives
-    ''' "NOK;reason;".
+    ''' Shows a rights (ADR) answer file and returns the HTML page shown. A file that can't be read
+    ''' gives "NOK;reason;".
     ''' </summary>
     Public Function VoirADR(ByVal Fichier As String) As String
         If SVJob.AppPath = "" Then SVJob.AppPath = Application.StartupPath
         Dim Ecran As New ADR_VIEW
         Ecran.FichierEntree = Fichier
-        Ecran.FichierRetour = SVJob.AppPath & "\retouradr.txt"
         Try
-            If Fichier <> "" Then Ecran.ADR_VOIR()
+            Ecran.ADR_VOIR()
         Catch ex As Exception
             Return "NOK;" & ex.Message & ";"
         End Try
         Ecran.ShowDialog()
-        Return If(Fichier <> "", SVJob.AppPath & "\adr.html", Ecran.FichierRetour)
+        Return SVJob.AppPath & "\adr.html"
+    End Function
+
+    ''' <summary>
+    ''' Opens the rights (ADR) request screen for the patient of the card blocks, the reference date
+    ''' being the day's; returns the exchange file that "Lire ADR" writes.
+    ''' </summary>
+    Public Function DemanderADR(ByVal CPSBLOC1 As String, ByVal CPSBLOC2 As String, ByVal BLOC101 As String, ByVal B104 As String, ByVal Porteur As String) As String
+        Initialiser(CPSBLOC1, CPSBLOC2, BLOC101, B104, Porteur)
+        SVJob.DateReference = Date.Today.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
+        Dim Ecran As New ADR_VIEW
+        Ecran.FichierRetour = SVJob.AppPath & "\retouradr.txt"
+        Ecran.ShowDialog()
+        Return Ecran.FichierRetour
     End Function
 
     ''' <summary>Opens the sick-leave notice screen; CallBack is the host's window procedure (0: none).</summary>
@@ -211,14 +222,20 @@ Public Class TLSWrapper
     ''' <summary>
     ''' Reads an INSi answer (a Resultat file, or with CNDA a test file holding the SOAP answer) and
     ''' returns the identity found as "INS;Clé;OID;Nom;Prénom;Sexe;Date de naissance;Lieu;", or the
-    ''' report "Code;Libellé;" when none; shown in a message box unless Silencieux.
+    ''' report "Code;Libellé;" when none; shown in a message box unless Silencieux. A file that can't
+    ''' be read, or holds no Resultat, gives "NOK;reason;".
     ''' </summary>
     Public Function VoirINS(ByVal Fichier As String, ByVal CNDA As Boolean, ByVal Silencieux As Boolean) As String
         If Not Path.IsPathRooted(Fichier) Then Fichier = SVJob.AppPath & "\" & Fichier
         Dim Document As New XmlDocument
-        Document.Load(Fichier)
+        Try
+            Document.Load(Fichier)
+        Catch ex As Exception
+            Return "NOK;" & ex.Message & ";"
+        End Try
         Dim Noeud As XmlNode = Document.DocumentElement
         If CNDA Then Noeud = Document.SelectSingleNode("//*[local-name()='Resultat']")
+        If Noeud Is Nothing OrElse Noeud.LocalName <> "Resultat" Then Return "NOK;Aucun Resultat INSi dans " & Fichier & ";"
         Dim Lecture As New XmlSerializer(GetType(WelnoVik.ServiceINSI.Resultat), New XmlRootAttribute(Noeud.LocalName) With {.Namespace = Noeud.NamespaceURI})
         Dim Resultat As WelnoVik.ServiceINSI.Resultat = CType(Lecture.Deserialize(New XmlNodeReader(Noeud)), WelnoVik.ServiceINSI.Resultat)
 
@@ -327,10 +344,11 @@ Public Class TLSWrapper
                             If NomChamp = "DetailPrestationRejet" Then
                                 Dim Parties() As String = ValeurChamp.Split("%"c)
                                 For i As Integer = 0 To Parties.Length - 2 Step 2
-                                    ElementChamp.AppendChild(Document.CreateElement(Parties(i))).InnerText = Parties(i + 1)
+                                    Dim Detail As XmlElement = ElementChamp.AppendChild(Document.CreateElement(Parties(i)))
+                                    If Parties(i + 1) <> "" Then Detail.InnerText = Parties(i + 1)
                                 Next
                             Else
-                                ElementChamp.InnerText = ValeurChamp
+                                If ValeurChamp <> "" Then ElementChamp.InnerText = ValeurChamp
                             End If
                         Next
                     Next
@@ -341,7 +359,8 @@ Public Class TLSWrapper
                         If Enfant Is Nothing Then Enfant = Parent.AppendChild(Document.CreateElement(Partie))
                         Parent = Enfant
                     Next
-                    Parent.InnerText = Valeur
+                    ' An empty value leaves the element empty (an empty text node is saved as a line break by Mono).
+                    If Valeur <> "" Then Parent.InnerText = Valeur
                 End If
             Next
             Document.Save(FichierXml)

@@ -9,7 +9,7 @@ using Nldap = Novell.Directory.Ldap;
 
 namespace System.DirectoryServices.Protocols
 {
-    public enum AuthType { Anonymous, Basic }
+    public enum AuthType { Anonymous }
 
     public enum SearchScope { Base, OneLevel, Subtree }
 
@@ -79,8 +79,6 @@ namespace System.DirectoryServices.Protocols
         }
 
         public object this[int index] => valeurs[index];
-
-        public int Count => valeurs.Count;
     }
 
     /// <summary>The attributes of an entry by name (case ignored); enumerates DictionaryEntry(name, DirectoryAttribute).</summary>
@@ -107,8 +105,6 @@ namespace System.DirectoryServices.Protocols
     public class SearchResultEntryCollection : ReadOnlyCollectionBase
     {
         internal void Ajouter(SearchResultEntry entree) => InnerList.Add(entree);
-
-        public SearchResultEntry this[int index] => (SearchResultEntry)InnerList[index];
     }
 
     public class SearchResponse : DirectoryResponse

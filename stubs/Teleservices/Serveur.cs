@@ -121,6 +121,8 @@ namespace Teleservices
             var enveloppe = new XDocument(new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "s", Soap), new XElement(Soap + "Body", reponse)));
             byte[] octets = new UTF8Encoding(false).GetBytes(enveloppe.ToString(SaveOptions.DisableFormatting));
             contexte.Response.StatusCode = statut;
+            // Each answer closes its connection: a client never sends its next request on one that this server has dropped.
+            contexte.Response.KeepAlive = false;
             contexte.Response.ContentType = Soap == Soap11 ? "text/xml; charset=utf-8" : "application/soap+xml; charset=utf-8";
             contexte.Response.ContentLength64 = octets.Length;
             contexte.Response.OutputStream.Write(octets, 0, octets.Length);

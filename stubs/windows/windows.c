@@ -1,18 +1,16 @@
 /*
  * Stand-in for the Windows calls VelraRo declares: kernel32 (INI files, Windows folder),
- * user32 (the host program's window procedure), advapi32 (user name). It is not Windows.
+ * user32 (the host program's window procedure). It is not Windows.
  * INI files are read and written for real; '\' in their paths is taken as '/'.
  * CallWindowProcA does the host's part of the document handshake: the forms write
  * [RESULTAT] TITRE= into their INI file and wait for FICHIER= to change from OFF; the stand-in
  * answers with the path of the document to write, <INI folder>/<title>.pdf.
  */
 #include <ctype.h>
-#include <pwd.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
 #include <strings.h>
-#include <unistd.h>
 
 #define MAX_LIGNES 2048
 #define LONGUEUR 1024
@@ -91,14 +89,6 @@ unsigned int GetPrivateProfileStringA(const char *section, const char *cle, cons
     return (unsigned int)l;
 }
 
-unsigned int GetPrivateProfileIntA(const char *section, const char *cle, int defaut, const char *fichier)
-{
-    char (*lignes)[LONGUEUR] = tampon();
-    int n = lire_lignes(fichier, lignes);
-    const char *v = chercher(lignes, n, section, cle);
-    return v ? (unsigned int)atoi(v) : (unsigned int)defaut;
-}
-
 /* Sets section/key to valeur (a NULL value removes the key), creating file and section. */
 int WritePrivateProfileStringA(const char *section, const char *cle, const char *valeur, const char *fichier)
 {
@@ -139,30 +129,6 @@ unsigned int GetWindowsDirectoryA(char *retour, unsigned int taille)
     if (!d) d = "/etc";
     snprintf(retour, taille, "%s", d);
     return (unsigned int)strlen(retour);
-}
-
-int GetUserNameA(char *retour, int *taille)
-{
-    struct passwd *p = getpwuid(getuid());
-    const char *nom = p ? p->pw_name : "utilisateur";
-    if ((int)strlen(nom) + 1 > *taille) { *taille = (int)strlen(nom) + 1; return 0; }
-    snprintf(retour, *taille, "%s", nom);
-    *taille = (int)strlen(nom) + 1;
-    return 1;
-}
-
-/* Window longs of the host's windows, by window and index. */
-static struct { long fenetre, index, valeur; } longs[64];
-
-long SetWindowLongA(long fenetre, long index, long valeur)
-{
-    for (int i = 0; i < 64; i++)
-        if ((longs[i].fenetre == fenetre && longs[i].index == index) || (!longs[i].fenetre && !longs[i].index)) {
-            long precedent = longs[i].valeur;
-            longs[i].fenetre = fenetre; longs[i].index = index; longs[i].valeur = valeur;
-            return precedent;
-        }
-    return 0;
 }
 
 /* The host's window procedure: answers the document request the form wrote in its INI file. */

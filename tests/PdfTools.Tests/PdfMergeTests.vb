@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.Drawing
 Imports System.Globalization
 Imports System.Text
@@ -48,7 +49,7 @@ Public Class PdfMergeTests
     End Function
 
     <Fact>
-    Sub B2EnRichi_EcritLaTableEtLesCumulsDuLot()
+    Sub PdfTools_B2ENRICHI_EcritLaTableEtLesCumulsDuLot()
         File.WriteAllText(Fichier("lot.txt"),
             "ENTETE;Cabinet Legrand" & vbCrLf &
             "TITRE;Bordereau" & vbCrLf &
@@ -58,7 +59,9 @@ Public Class PdfMergeTests
             "FSE;SV;02/12/2026;MARTIN;Claire;G;1;;26,50;26,50;18,55;7,95" & vbCrLf &
             "FINLOT" & vbCrLf, Encoding.GetEncoding(1252))
 
-        Call New PdfMerge().B2EnRichi(Fichier("lot.txt"), Fichier("lot.pdf"))
+        ' As a user runs it, from the folder of the data file.
+        Dim commande As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PdfTools.exe") & """ B2ENRICHI lot.txt lot.pdf") With {.UseShellExecute = False, .WorkingDirectory = dossier}
+        Process.Start(commande).WaitForExit()
 
         Dim texte = New PdfMerge().ParsePdfText(Fichier("lot.pdf"))
         Assert.Contains("Prénom", texte)
@@ -78,6 +81,8 @@ Public Class PdfMergeTests
             File.ReadAllBytes(Pdf("b.pdf", "Trois"))}
 
         File.WriteAllBytes(Fichier("fusion.pdf"), New PdfMerge().MergeFiles(fichiers))
+
+        Assert.EndsWith("%%EOF", Encoding.ASCII.GetString(File.ReadAllBytes(Fichier("fusion.pdf"))).TrimEnd())
 
         Assert.Equal(3, New PdfReader(Fichier("fusion.pdf")).NumberOfPages)
         Dim page3 = New PdfMerge().ParsePdfText(Fichier("fusion.pdf"), 3, 3)

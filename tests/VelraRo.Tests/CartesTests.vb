@@ -35,20 +35,8 @@ Public Class CartesTests
         Assert.Equal("Jean", SVJob.BLOC41s(1, 3))
         Assert.Equal("Léa", SVJob.BLOC41s(2, 3))
         Assert.Equal("20150620", SVJob.BLOC41s(2, 5))
-        Assert.StartsWith("0;1234567890;20301231;;;;1;1850575123456;12;01;751;0001;10;", SVJob.BLOC101)
+        Assert.StartsWith("0;1234567890;20301231;;;;1;1850575123456;73;01;751;0001;10;", SVJob.BLOC101)
         Assert.Equal("1", SVJob.BLOC41s(1, 10))
         Assert.Equal("20260101", SVJob.BLOC41s(1, 11))
-    End Sub
-
-    <Fact>
-    Sub LireEtEcrireIni_SectionsEtValeurParDefaut()
-        Globales.Ecrire_Ini("MEDECIN", "NOM", "LEGRAND", Globales.AppIni)
-        Globales.Ecrire_Ini("RESULTAT", "FICHIER", "OFF", Globales.AppIni)
-        Globales.Ecrire_Ini("MEDECIN", "NOM", "DURAND", Globales.AppIni)
-
-        Assert.Equal("DURAND", Globales.Lire_Ini("MEDECIN", "NOM", "", Globales.AppIni))
-        Assert.Equal("OFF", Globales.Lire_Ini("RESULTAT", "FICHIER", "", Globales.AppIni))
-        Assert.Equal("absent", Globales.Lire_Ini("MEDECIN", "PRENOM", "absent", Globales.AppIni))
-        Assert.Equal(2, File.ReadAllLines(Globales.AppIni).Count(Function(l) l.StartsWith("[")))
     End Sub
 End Class

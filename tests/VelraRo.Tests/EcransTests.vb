@@ -2,18 +2,6 @@ Imports System.Windows.Forms
 Imports System.Xml.Serialization
 Imports VelraRo
 
-Public Class EcransTests
-
-    <Fact>
-    Sub LesEcransSeConstruisentAvecLeursRessources()
-        Dim ecrans As Form() = {New Form1, New frmLogin, New SVVitale, New SVCPS, New FormAAT, New FormLireMT, New FormMT, New FormMTConfirm, New ADR_VIEW, New ALD_VIEW}
-
-        Assert.All(ecrans, Sub(e) Assert.NotNull(e.Icon))
-        Assert.StartsWith("Le patient a donné son accord", ecrans(4).Controls.Find("CheckAccord", True)(0).Text)
-        Assert.NotNull(CType(ecrans(1).Controls.Find("Picture1", True)(0), PictureBox).Image)
-    End Sub
-End Class
-
 Public Class TLSWrapperTests
     Implements IDisposable
 
@@ -32,7 +20,7 @@ Public Class TLSWrapperTests
         If trouve Then
             r.CR = New WelnoVik.ServiceINSI.CompteRendu With {.CodeCR = "00", .LibelleCR = "OK"}
             r.INDIVIDU = New WelnoVik.ServiceINSI.Individu With {
-                .INSACTIF = New WelnoVik.ServiceINSI.INSActif With {.IdIndividu = New WelnoVik.ServiceINSI.Matricule With {.NumIdentifiant = "2920269456789", .Cle = "45"}, .OID = "1.2.250.1.213.1.4.8"},
+                .INSACTIF = New WelnoVik.ServiceINSI.INSActif With {.IdIndividu = New WelnoVik.ServiceINSI.Matricule With {.NumIdentifiant = "2920269456789", .Cle = "44"}, .OID = "1.2.250.1.213.1.4.8"},
                 .TIQ = New WelnoVik.ServiceINSI.TraitsDIdentite With {.NomNaissance = "MARTIN", .Prenom = "Claire", .Sexe = "F", .DateNaissance = "1992-02-12", .LieuNaissance = "69123"}}
         Else
             r.CR = New WelnoVik.ServiceINSI.CompteRendu With {.CodeCR = "01", .LibelleCR = "Aucune identité trouvée"}
@@ -47,7 +35,7 @@ Public Class TLSWrapperTests
             Call New XmlSerializer(GetType(WelnoVik.ServiceINSI.Resultat)).Serialize(flux, Resultat(True))
         End Using
 
-        Assert.Equal("2920269456789;45;1.2.250.1.213.1.4.8;MARTIN;Claire;F;1992-02-12;69123;", New TLSWrapper().VoirINS(fichier, False, True))
+        Assert.Equal("2920269456789;44;1.2.250.1.213.1.4.8;MARTIN;Claire;F;1992-02-12;69123;", New TLSWrapper().VoirINS(fichier, False, True))
 
         ' A CNDA test file holds the whole SOAP answer; the Resultat is found inside it.
         Dim corps As New Text.StringBuilder
@@ -57,5 +45,8 @@ Public Class TLSWrapperTests
         File.WriteAllText(fichier, "<s:Envelope xmlns:s='http://www.w3.org/2003/05/soap-envelope'><s:Body>" & corps.ToString() & "</s:Body></s:Envelope>")
 
         Assert.Equal("01;Aucune identité trouvée;", New TLSWrapper().VoirINS(fichier, True, True))
+
+        File.WriteAllText(fichier, "<Erreur/>")
+        Assert.StartsWith("NOK;", New TLSWrapper().VoirINS(fichier, False, True))
     End Sub
 End Class

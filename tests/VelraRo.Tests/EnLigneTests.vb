@@ -1,4 +1,5 @@
 Imports System.Windows.Forms
+Imports System.Xml.Serialization
 Imports VelraRo
 
 ''' <summary>The screens' online jobs against the stand-ins, with the test cards.</summary>
@@ -14,28 +15,48 @@ Public Class EnLigneTests
     End Sub
 
     <Fact>
-    Sub LireMT_AfficheEtEcritLeMedecinDeclare()
-        Dim ecran As New FormLireMT With {.FichierRetour = Path.Combine(dossier, "retourliremt.txt")}
+    Sub LireMT_LeNIRSaisiAvecSaCleDonneLeMedecinDeclare()
+        Dim medecin As String = ""
+        poste.Quand(Of FormLireMT)(Sub(ecran)
+                                       Dim onglets = Poste.Controle(Of TabControl)(ecran, "TabControl1")
+                                       onglets.SelectedTab = Poste.Controle(Of TabPage)(ecran, "TabPageBasePatient")
+                                       For Each champ In {"txNIR=1850575123456", "txCle=73", "txRang=1", "txRegime=01", "txCaisse=751", "txCentre=0001", "txDateNaissance=19850515"}
+                                           Poste.Controle(Of TextBox)(ecran, champ.Split("="c)(0)).Text = champ.Split("="c)(1)
+                                       Next
+                                       Poste.Controle(Of Button)(ecran, "BtLireMT").PerformClick()
+                                       medecin = Poste.Controle(Of Label)(ecran, "LNomMedecin").Text
+                                   End Sub)
 
-        Assert.Equal("OK", ecran.LireMTEx("010001234567", True))
+        Dim retour = New TLSWrapper().LireMT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0, 0)
 
-        Assert.Equal("LEGRAND", ecran.Controls.Find("LNomMedecin", True)(0).Text)
-        Assert.Contains("NOM;LEGRAND;", File.ReadAllText(ecran.FichierRetour))
-        Assert.Contains("CP;75011;", File.ReadAllText(ecran.FichierRetour))
+        Assert.Equal("LEGRAND", medecin)
+        Assert.Contains("NOM;LEGRAND;", File.ReadAllText(retour))
+        Assert.Contains("CP;75011;", File.ReadAllText(retour))
     End Sub
 
     <Fact>
     Sub ADR_LaDemandeDeDroitsEcritLeFichierDEchangeEtLaPage()
-        SVJob.DateReference = "15/12/2026"
-        Dim ecran As New ADR_VIEW With {.FichierEntree = "", .FichierRetour = Path.Combine(dossier, "retouradr.txt")}
-        ecran.Show()
+        poste.Quand(Of ADR_VIEW)(Sub(ecran) Poste.Controle(Of Button)(ecran, "BtADR").PerformClick())
 
-        Assert.Equal("OK", ecran.ADR_DemandeFlux("010001234567"))
+        Dim retour = New TLSWrapper().DemanderADR(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1")
 
-        Assert.Contains("DATEDELAREPONSE;", File.ReadAllText(ecran.FichierRetour))
-        Assert.Contains("DUPONT", File.ReadAllText(ecran.FichierRetour))
+        Assert.Contains("DATEDELAREPONSE;" & Date.Today.ToString("dd/MM/yyyy") & ";", File.ReadAllText(retour))
+        Assert.Contains("104;1;DUPONT;", File.ReadAllText(retour))
         Assert.Contains("Droits ouverts", File.ReadAllText(Path.Combine(SVJob.AppPath, "adr.html")))
-        ecran.Close()
+    End Sub
+
+    <Fact>
+    Sub VoirADR_LaReponseEnregistreeDonneLaPage()
+        Dim reponse = Path.Combine(dossier, "reponseadr.xml")
+        Using flux = File.Create(reponse)
+            Call New XmlSerializer(GetType(WelnoVik.ServiceADR.Reponse_SE_INFO_ADR)).Serialize(flux, New WelnoVik.ServiceADR.Reponse_SE_INFO_ADR With {
+                .DatedelaReponse = Date.Today, .CompteRendu = New WelnoVik.ServiceADR.CompteRendu_SE_INFO_ADR With {.CodeduDiagnostic = "00", .LibelleduDiagnostic = "Droits ouverts"},
+                .BeneficiaireDeSoins = New WelnoVik.ServiceADR.BeneficiaireDeSoins_SE_INFO_ADR With {.NomdeFamille = "MARTIN", .Prenom = "Claire"}})
+        End Using
+        poste.Quand(Of ADR_VIEW)(Sub(ecran) ecran.Close())
+
+        Assert.Contains("MARTIN", File.ReadAllText(New TLSWrapper().VoirADR(reponse)))
+        Assert.StartsWith("NOK;", New TLSWrapper().VoirADR(Path.Combine(dossier, "absent.xml")))
     End Sub
 
     <Fact>
@@ -51,32 +72,70 @@ Public Class EnLigneTests
         Dim job As New TLSWrapper
         Dim fichier = Path.Combine(dossier, "ins.xml")
 
-        Assert.Equal("OK;2920269456789;45;1.2.250.1.213.1.4.8;", job.DemanderINS(False, True, Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", fichier, "MARTIN;Claire;1992-02-12;F;69123", "", "guid"))
-        Assert.Equal("OK;1850575123456;12;1.2.250.1.213.1.4.8;", job.DemanderINS(False, False, Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", fichier, "", "", "guid"))
-        Assert.Equal("1850575123456;12;1.2.250.1.213.1.4.8;DUPONT;Jean;M;1985-05-15;75056;", job.VoirINS(fichier, False, True))
-        Assert.Equal("OK;00;Identité vérifiée;", job.VerifierINS(Poste.CPS1, Poste.CPS2, fichier, "1850575123456;12;1.2.250.1.213.1.4.8;DUPONT;Jean;M;1985-05-15;75056;", ""))
-        Assert.Equal("OK;02;Traits d'identité non concordants;", job.VerifierINS(Poste.CPS1, Poste.CPS2, fichier, "1850575123456;12;1.2.250.1.213.1.4.8;DUPONT;Paul;M;1985-05-15;75056;", ""))
+        Assert.Equal("OK;2920269456789;44;1.2.250.1.213.1.4.8;", job.DemanderINS(False, True, Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", fichier, "MARTIN;Claire;1992-02-12;F;69123", "", "guid"))
+        Assert.Equal("OK;1850575123456;73;1.2.250.1.213.1.4.8;", job.DemanderINS(False, False, Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", fichier, "", "", "guid"))
+        Assert.Equal("OK;00;Identité vérifiée;", job.VerifierINS(Poste.CPS1, Poste.CPS2, fichier, "1850575123456;73;1.2.250.1.213.1.4.8;DUPONT;Jean;M;1985-05-15;75056;", ""))
+        Assert.StartsWith("NOK;EXCEPTION;", job.VerifierINS(Poste.CPS1, Poste.CPS2, fichier, "abc", ""))
+    End Sub
+
+    ''' <summary>On the sick-leave screen: the reason "Lombalgie commune" from the referential's menu, then a double-click on an indicative duration.</summary>
+    Shared Sub ChoisirMotifEtDuree(ecran As FormAAT)
+        Dim menu = CType(GetType(FormAAT).GetProperty("MenuMotif", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ecran), ContextMenuStrip)
+        CType(menu.Items(0), ToolStripMenuItem).DropDownItems(0).PerformClick()
+        Dim grille = Poste.Controle(Of DataGridView)(ecran, "DataGridView1")
+        Dim cellule = grille.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) CStr(c.Value) = "15j")
+        Dim clic As New DataGridViewCellMouseEventArgs(cellule.ColumnIndex, cellule.RowIndex, 0, 0, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+        GetType(DataGridView).GetMethod("OnCellMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grille, {clic})
     End Sub
 
     <Fact>
-    Sub MICA_EcritSaTrace()
-        Dim trace = Path.Combine(dossier, "mica.txt")
+    Sub AAT_LAvisEnvoyeRemplitLeCerfaEtLeCerfaSeulSeRefait()
+        Dim cerfa = Path.GetFullPath("AATOUT.PDF")
+        Dim jours As Decimal
+        poste.Quand(Of FormAAT)(Sub(ecran)
+                                    ChoisirMotifEtDuree(ecran)
+                                    jours = Poste.Controle(Of NumericUpDown)(ecran, "NumericUpDown1").Value
+                                    Poste.Controle(Of CheckBox)(ecran, "CheckAccord").Checked = True
+                                    Poste.Controle(Of Button)(ecran, "BtEnvoi").PerformClick()
+                                End Sub)
 
-        Assert.Equal("OK", New TLSWrapper().CheckMICA(trace))
-        Assert.Contains("0012345678;Present;", File.ReadAllText(trace))
+        Call New TLSWrapper().DemanderAAT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0)
+
+        Assert.Equal(15D, jours)
+        Assert.Contains(poste.Messages, Function(m) m.Contains("a bien été transmis"))
+        Assert.DoesNotContain(poste.Messages, Function(m) m.Contains("Exception"))
+        Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(cerfa).AcroFields.Fields.Count)
+
+        ' The same file again in the same run: "Cerfa" alone on a new screen.
+        File.WriteAllBytes(cerfa, {})
+        poste.Quand(Of FormAAT)(Sub(ecran)
+                                    ChoisirMotifEtDuree(ecran)
+                                    Poste.Controle(Of Button)(ecran, "BtCerfa").PerformClick()
+                                End Sub)
+        Call New TLSWrapper().DemanderAAT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0)
+
+        Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(cerfa).AcroFields.Fields.Count)
     End Sub
 
     <Fact>
-    Sub MT_LaDeclarationEnvoyeeDonneLAccuseEtLeCerfaSeRemplit()
+    Sub MT_DeuxDeclarationsDonnentLeursAccusesEtLeCerfaSeRemplit()
+        ' Another patient than the reading test's, whose declared doctor this one would change.
+        File.Copy(Path.Combine(Poste.Racine(), "stubs", "cartes", "vitale2.txt"), Path.Combine(dossier, "vitale.txt"), True)
+        Call New TLSWrapper().ControlerCartesInitiales()
+        SVJob.Vitale_Assure = "0;2345678901;20301231;;;;1;2920269456789;44;01;691;0002;10;"
+        SVJob.Vitale_Beneficiaire = "BERNARD;MARTIN;Claire;;5 PLACE BELLECOUR;;69002 LYON;;2920269456789;44;20100301;19920212;1;00;"
         Dim ecran As New FormMT
-        File.Delete(Path.Combine(SVJob.AppPath, "MT_AR.PDF"))
-
-        Assert.Equal("OK", ecran.Demande_MTV3Ex("0751234567"))
-        Assert.True(File.Exists(Path.Combine(SVJob.AppPath, "MT_AR.PDF")))
-
+        Dim accuse = Path.Combine(SVJob.AppPath, "MT_AR.PDF")
         Dim valeurs = Path.Combine(dossier, "mt.txt")
-        File.WriteAllText(valeurs, "nom;DUPONT" & vbLf & "prénom;Jean" & vbLf)
-        ecran.PDF_Remplir(Path.Combine(SVJob.AppPath, "Data", "MT.PDF"), Path.Combine(dossier, "mt.pdf"), valeurs)
-        Assert.True(New FileInfo(Path.Combine(dossier, "mt.pdf")).Length > 0)
+        File.WriteAllText(valeurs, "nom;MARTIN" & vbLf & "prénom;Claire" & vbLf)
+
+        For Each fois In {1, 2}
+            File.WriteAllBytes(accuse, {})
+            Assert.Equal("OK", ecran.Demande_MTV3Ex("0751234567"))
+            Assert.True(New FileInfo(accuse).Length > 0)
+
+            ecran.PDF_Remplir(Path.Combine(SVJob.AppPath, "Data", "MT.PDF"), Path.Combine(dossier, "mt.pdf"), valeurs)
+            Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(Path.Combine(dossier, "mt.pdf")).AcroFields.Fields.Count)
+        Next
     End Sub
 End Class

@@ -33,6 +33,16 @@ namespace WelnoVik.Tests
         }
 
         [Fact]
+        public void SearchUserLDAP_LesApprentisDuNomSeulement()
+        {
+            string fiches = new AnnuaireMSSante().SearchUserLDAP("MARTY");
+
+            Assert.Contains("Nom : MARTY" + Environment.NewLine + "Prénom : Blanche" + Environment.NewLine + "Username : blanche.marty", fiches);
+            Assert.Contains("OU : structure", fiches);
+            Assert.Equal("", new AnnuaireMSSante().SearchUserLDAP("DUPONT"));
+        }
+
+        [Fact]
         public void GetCategories_ListeLesCategoriesDeLaStructure()
         {
             string categories = new AnnuaireMSSante().GetCategories("annuaire", "Medecin");

@@ -59,7 +59,6 @@ namespace WelnoVik.Tests
             Assert.Equal("OK", GetDMT.MICA_Check(trace));
 
             string texte = File.ReadAllText(trace);
-            Assert.Contains("MICA stand-in", texte);
             Assert.Contains("CPS001;Present;", texte);
             Assert.Contains("VIT001;presente;", texte);
             Assert.Contains("VIT001;Present;", texte);

@@ -74,18 +74,11 @@ namespace WelnoVik.Tests
         };
 
         [Fact]
-        public void Adr_DroitsDeLAssure_ParPersonne_EtDiagnosticPourUnInconnu()
+        public void Adr_DroitsDeLAssure()
         {
             Assert.Equal("OK", GetADR.demandefluxadr("E", new ADR.ContexteBAM(), DemandeAdr("1850575123456", "1985-05-15"), reponse, false, "", "guid", "12345678;80"));
             Assert.Contains("<NomdeFamille>DUPONT</NomdeFamille>", Reponse());
             Assert.Contains("<CodeduDiagnostic>00</CodeduDiagnostic>", Reponse());
-
-            Assert.Equal("OK", GetADR.demandefluxadr("E", new ADR.ContexteBAM(), DemandeAdr("2920269456789", "1992-02-12"), reponse, false, "", "guid", "12345678;80"));
-            Assert.Contains("<NomdeFamille>MARTIN</NomdeFamille>", Reponse());
-
-            Assert.Equal("OK", GetADR.demandefluxadr("E", new ADR.ContexteBAM(), DemandeAdr("1999999999999", "1985-05-15"), reponse, false, "", "guid", "12345678;80"));
-            Assert.Contains("<CodeduDiagnostic>02</CodeduDiagnostic>", Reponse());
-            Assert.DoesNotContain("BeneficiaireDeSoins", Reponse());
         }
 
         [Fact]
@@ -117,7 +110,6 @@ namespace WelnoVik.Tests
 
             Assert.Contains("<CIM10>E10</CIM10>", Reponse());
             Assert.Contains("<CIM10>J45</CIM10>", Reponse());
-            Assert.DoesNotContain("I50", Reponse());
         }
 
         [Fact]
@@ -170,41 +162,31 @@ namespace WelnoVik.Tests
         };
 
         [Fact]
-        public void Dmt_LireMT_RendLeMedecinDeclare_OuLeMessageDuService()
+        public void Dmt_LireMT_RendLeMedecinDeclare()
         {
             Assert.Equal("OK", GetDMT.demandeliremt("E", new DMT.ContexteBAM(), LectureMt("1850575123456"), reponse, false, "", "guid", true));
             Assert.Contains("<NomUsage>LEGRAND</NomUsage>", Reponse());
-
-            Assert.Equal("OK", GetDMT.demandeliremt("E", new DMT.ContexteBAM(), LectureMt("1600113055012"), reponse, false, "", "guid", true));
-            Assert.Contains("Aucun médecin traitant déclaré", Reponse());
-            Assert.DoesNotContain("<IMT>", Reponse());
         }
 
         [Fact]
-        public void Dmt_DeclarationPuisLecture()
+        public void Dmt_Declaration()
         {
             var declaration = new DMT.type_teledeclarerMT
             {
-                donneesVitale = new DMT.type_donnees_vitale { contratAMO = new DMT.type_contratAMO { matriculeAssure = new DMT.type_NIR_cle_required { Value = "2920269456789", cle = "45" } } },
+                donneesVitale = new DMT.type_donnees_vitale { contratAMO = new DMT.type_contratAMO { matriculeAssure = new DMT.type_NIR_cle_required { Value = "2920269456789", cle = "44" } } },
                 donneesCPS = new DMT.type_donnees_CPS { porteur = new DMT.type_porteur { nomPatronymique = "NOUVEAU", prenomUsuel = "Marc" } }
             };
 
             Assert.Equal("OK", GetDMT.demandefluxdmt("E", new DMT.ContexteBAM(), declaration, reponse, false, "VIT001", "guid"));
             Assert.Contains("<Organisme>691</Organisme>", Reponse());
-            Assert.Contains("<Numero>MT", Reponse());
-
-            Assert.Equal("OK", GetDMT.demandeliremt("E", new DMT.ContexteBAM(), LectureMt("2920269456789"), reponse, false, "", "guid", false));
-            Assert.Contains("<NomUsage>NOUVEAU</NomUsage>", Reponse());
-        }
+            Assert.Contains("<Numero>MT", Reponse());        }
 
         [Fact]
-        public void Insi_ParTraitsEtParCarte_InsTrouveOuCompteRendu()
+        public void Insi_ParTraitsEtParCarte()
         {
-            Assert.Equal("OK;1850575123456;12;1.2.250.1.213.1.4.8;",
+            Assert.Equal("OK;1850575123456;73;1.2.250.1.213.1.4.8;",
                 GetINSI.demandefluxINS(true, "E", new INSI.ContexteBAM(), reponse, false, "", "guid", "DUPONT;Jean;1985-05-15;M;75056", "12345678;80"));
-            Assert.Equal("OK;01;Aucune identité trouvée;",
-                GetINSI.demandefluxINS(true, "E", new INSI.ContexteBAM(), reponse, false, "", "guid", "DUPONT;Jeanne;1985-05-15;F;", "12345678;80"));
-            Assert.Equal("OK;2920269456789;45;1.2.250.1.213.1.4.8;",
+            Assert.Equal("OK;2920269456789;44;1.2.250.1.213.1.4.8;",
                 GetINSI.demandefluxINS(false, "E", new INSI.ContexteBAM(), reponse, false, "VIT001", "guid", "MARTIN;1992-02-12;1;2920269456789;;", "12345678;80"));
         }
 

@@ -417,9 +417,6 @@ namespace WelnoVik.ServiceAATv2 {
         public AATv2ServiceClient() {
         }
 
-        public AATv2ServiceClient(string endpointConfigurationName) : base(endpointConfigurationName) {
-        }
-
         GetVersionsReferentielResponseMessage AATv2ServicePortType.GetVersionsReferentiel(GetVersionsReferentielMessage request) {
             return base.Channel.GetVersionsReferentiel(request);
         }

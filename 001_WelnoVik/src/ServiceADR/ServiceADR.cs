@@ -884,9 +884,6 @@ namespace WelnoVik.ServiceADR {
         public ADRServicePortTypeClient() {
         }
 
-        public ADRServicePortTypeClient(string endpointConfigurationName) : base(endpointConfigurationName) {
-        }
-
         acquerirLesDroitsResponse ADRServicePortType.acquerirLesDroits(acquerirLesDroitsRequest request) {
             return base.Channel.acquerirLesDroits(request);
         }

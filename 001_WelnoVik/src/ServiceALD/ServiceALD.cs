@@ -163,9 +163,6 @@ namespace WelnoVik.ServiceALD {
         public AffectionLongueDureeServiceClient() {
         }
 
-        public AffectionLongueDureeServiceClient(string endpointConfigurationName) : base(endpointConfigurationName) {
-        }
-
         listerResponseMessage AffectionLongueDureeService.lister(listerMessage request) {
             return base.Channel.lister(request);
         }

@@ -465,9 +465,6 @@ namespace WelnoVik.ServiceDMT {
         public DMTServiceClient() {
         }
 
-        public DMTServiceClient(string endpointConfigurationName) : base(endpointConfigurationName) {
-        }
-
         TeledeclarerMTResponseMessage DMTServicePortType.TeledeclarerMT(TeledeclarerMTMessage request) {
             return base.Channel.TeledeclarerMT(request);
         }

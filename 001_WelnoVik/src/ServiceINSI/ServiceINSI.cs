@@ -224,9 +224,6 @@ namespace WelnoVik.ServiceINSI {
         public CIRServiceClient() {
         }
 
-        public CIRServiceClient(string endpointConfigurationName) : base(endpointConfigurationName) {
-        }
-
         rechercherInsResponse CIRService.rechercherInsAvecTraitsIdentite(rechercherInsAvecTraitsIdentite request) {
             return base.Channel.rechercherInsAvecTraitsIdentite(request);
         }
