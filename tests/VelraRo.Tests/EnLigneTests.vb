@@ -42,7 +42,7 @@ Public Class EnLigneTests
 
         Assert.Contains("DATEDELAREPONSE;" & Date.Today.ToString("dd/MM/yyyy") & ";", File.ReadAllText(retour))
         Assert.Contains("104;1;DUPONT;", File.ReadAllText(retour))
-        Assert.Contains("Droits ouverts", File.ReadAllText(Path.Combine(SVJob.AppPath, "adr.html")))
+        Assert.Contains("date de référence " & Date.Today.ToString("yyyy-MM-dd"), File.ReadAllText(Path.Combine(SVJob.AppPath, "adr.html")))
     End Sub
 
     <Fact>
