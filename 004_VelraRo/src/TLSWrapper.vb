@@ -82,6 +82,7 @@ Public Class TLSWrapper
         If SVJob.AppPath = "" Then SVJob.AppPath = Application.StartupPath
         Dim Ecran As New ADR_VIEW
         Ecran.FichierEntree = Fichier
+        Ecran.FichierRetour = SVJob.AppPath & "\retouradr.txt"
         Try
             Ecran.ADR_VOIR()
         Catch ex As Exception
