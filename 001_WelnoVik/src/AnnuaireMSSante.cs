@@ -15,7 +15,7 @@ namespace WelnoVik
         {
             string content = "";
 
-            string path = "ldap://partenaires.annuaire.mssante.fr/ou=bal,o=mssante,c=fr";
+            string path = "LDAP://partenaires.annuaire.mssante.fr/ou=bal,o=mssante,c=fr";
             
             using (DirectoryEntry de = new DirectoryEntry(path))
             {
@@ -43,7 +43,7 @@ namespace WelnoVik
                             content = content + Environment.NewLine;
                             content = content + "OU : " + user.Properties["OU"][1];
                             content = content + Environment.NewLine;
-                            content = content + "Mail : " + user.Properties["userclass"][0];
+                            content = content + "Mail : " + user.Properties["mail"][0];
                             content = content + Environment.NewLine + "|=====================================|" + Environment.NewLine + Environment.NewLine;                     
                         }
                     }

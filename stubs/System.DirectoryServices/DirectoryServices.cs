@@ -1,6 +1,6 @@
 // Replacement for System.DirectoryServices, whose DirectoryEntry.InvokeGet throws
 // NotImplementedException under Mono. Only the members WelnoVik calls (an anonymous subtree search
-// of a directory named "ldap://host[:port]/base", entries read as text) are here; the work is
+// of a directory named "LDAP://host[:port]/base", entries read as text) are here; the work is
 // handed on to Mono's Novell.Directory.Ldap.
 using System;
 using System.Collections;

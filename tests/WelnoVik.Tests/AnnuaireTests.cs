@@ -39,6 +39,7 @@ namespace WelnoVik.Tests
 
             Assert.Contains("Nom : MARTY" + Environment.NewLine + "Prénom : Blanche" + Environment.NewLine + "Username : blanche.marty", fiches);
             Assert.Contains("OU : structure", fiches);
+            Assert.Contains("Mail : blanche.marty@sagefemme.mssante.fr", fiches);
             Assert.Equal("", new AnnuaireMSSante().SearchUserLDAP("DUPONT"));
         }
 
