@@ -80,20 +80,19 @@ namespace WelnoVik
             {
 	            using (XmlDictionaryReader reader = messageFault.GetReaderAtDetailContents())
                 {
-	                // Each non-end node is read with ReadElementString, so detail elements holding
-	                // child elements throw, and a repeated element name throws ArgumentException
-	                // on Add.
+	                // Each element is read whole with ReadInnerXml, so nested content is kept as
+	                // text, and values of a repeated element name are joined under one key.
 	                while (!reader.EOF)
 		            {
 			            // Find start element.
-			            if (reader.NodeType != XmlNodeType.EndElement)
+			            if (reader.NodeType == XmlNodeType.Element)
 			            {
 				            string key = reader.LocalName;
-				            string element = reader.ReadElementString();
-				            dictonnary.Add(key, element);
+				            string element = reader.ReadInnerXml();
+				            dictonnary[key] = dictonnary.ContainsKey(key) ? dictonnary[key] + " | " + element : element;
 			            }
 			            else
-				            reader.ReadEndElement();
+				            reader.Read();
 
 		            }
 	            }
@@ -150,8 +149,8 @@ namespace WelnoVik
             // Card readers are picked from this fixed list before the CPS list is read.
             TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new string[] { "Log_SV"};
             List<Cps> cpss = TLSi_AssertionLibrary.AssertionFactory.CpsList;
-            // Only this method checks for an empty CPS list; the other calls index cpss[0]
-            // directly and throw ArgumentOutOfRangeException when no card is present.
+            // Every call checks for an empty card list before indexing cpss[0], so a missing
+            // card is reported instead of throwing ArgumentOutOfRangeException.
             if(cpss.Count==0)
             {
                 return "NOK;La carte CPS est absente !;;";
@@ -201,6 +200,11 @@ namespace WelnoVik
             AATv2ServiceClient factory = new AATv2ServiceClient();
             TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new string[] { "Log_SV" };
             List<Cps> cpss = TLSi_AssertionLibrary.AssertionFactory.CpsList;
+            if (cpss.Count == 0)
+            {
+                File.WriteAllText(fichierreponse, "La carte CPS est absente !");
+                return 0;
+            }
             TLSi_AssertionLibrary.AssertionFactory assertionFactory = new TLSi_AssertionLibrary.AssertionFactory(cpss[0], null, RazCodePorteurCPS, "");
             assertionFactory.avecSignatureVitale = false;
             TLSi_AssertionLibrary.AssertionMessageInspector assertionDecorator = new TLSi_AssertionLibrary.AssertionMessageInspector(assertionFactory);
@@ -260,6 +264,11 @@ namespace WelnoVik
             AATv2ServiceClient factory = new AATv2ServiceClient();
             TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new string[] { "Log_SV" };
             List<Cps> cpss = TLSi_AssertionLibrary.AssertionFactory.CpsList;
+            if (cpss.Count == 0)
+            {
+                File.WriteAllText(fichierreponse, "La carte CPS est absente !");
+                return 0;
+            }
             TLSi_AssertionLibrary.AssertionFactory assertionFactory = new TLSi_AssertionLibrary.AssertionFactory(cpss[0], null, RazCodePorteurCPS, "");
             assertionFactory.avecSignatureVitale = false;
             TLSi_AssertionLibrary.AssertionMessageInspector assertionDecorator = new TLSi_AssertionLibrary.AssertionMessageInspector(assertionFactory);
@@ -320,8 +329,13 @@ namespace WelnoVik
              TLSi_AssertionLibrary.AssertionFactory.LecteursGalss = new string[] { "Log_SV" };
              List<Cps> cpss = TLSi_AssertionLibrary.AssertionFactory.CpsList;
              List<CarteVitale> vitales = TLSi_AssertionLibrary.AssertionFactory.VitaleList;
-             // Takes the first CPS and first Vitale card; an empty list throws here, outside the
-             // try, so Terminer is not called.
+             // Takes the first CPS and first Vitale card; an empty list ends the session and
+             // returns a NOK string.
+             if (cpss.Count == 0 || vitales.Count == 0)
+             {
+                 TLSi_AssertionLibrary.Mica.Instance.Terminer();
+                 return "NOK;;La carte CPS ou la carte Vitale est absente !;";
+             }
              TLSi_AssertionLibrary.AssertionFactory assertionFactory = new TLSi_AssertionLibrary.AssertionFactory(cpss[0], vitales[0], RazCodePorteurCPS, "");
              assertionFactory.avecSignatureVitale = true;
              try
@@ -354,9 +368,8 @@ namespace WelnoVik
 
                      if (fe != null)
                      {
-                        // SubCode is null for faults without a subcode, which throws here and ends
-                        // in the outer catch, leaving fichierreponse open and unwritten.
-                        string fe_code = fe.Code.SubCode.Name + ";";
+                        // SubCode is null for faults without a subcode; the code name is used then.
+                        string fe_code = (fe.Code.SubCode != null ? fe.Code.SubCode.Name : fe.Code.Name) + ";";
                         string fe_message = fe.Reason.ToString() + ";";
                          sw.Write(fe_code + fe_message);
                          sw.Flush();

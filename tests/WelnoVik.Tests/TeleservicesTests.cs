@@ -128,6 +128,10 @@ namespace WelnoVik.Tests
             cartes.Retirer("cps.txt");
 
             Assert.Equal("NOK;La carte CPS est absente !;;", GetAAT.demandereferentiel("E", reponse, false, "guid"));
+            Assert.Equal(0, GetAAT.demandermotifs("E", reponse, false, "guid"));
+            Assert.Equal("La carte CPS est absente !", Reponse());
+            Assert.Equal("NOK;;La carte CPS ou la carte Vitale est absente !;",
+                GetAAT.demandefluxaat("E", new AAT.ContexteBAM { Nature = "CTXBAM" }, Avis(DateTime.Today, DateTime.Today), reponse, false, "", "guid"));
         }
 
         static AAT.AvisArretTravail_SE_AvisArretTravail Avis(DateTime debut, DateTime fin) => new AAT.AvisArretTravail_SE_AvisArretTravail
@@ -193,16 +197,19 @@ namespace WelnoVik.Tests
         [Fact]
         public void GetMessageFault_EcritCodeRaisonEtDetail()
         {
-            var faute = MessageFault.CreateFault(Message.CreateMessage(XmlReader.Create(new StringReader(
-                "<s:Envelope xmlns:s='http://www.w3.org/2003/05/soap-envelope'><s:Body><s:Fault><s:Code><s:Value>s:Sender</s:Value></s:Code>" +
-                "<s:Reason><s:Text xml:lang='fr'>Motif refusé</s:Text></s:Reason><s:Detail><code>M12</code></s:Detail></s:Fault></s:Body></s:Envelope>")),
-                65536, MessageVersion.Soap12WSAddressing10), 65536);
-
-            string texte = GetAAT.GetMessageFault(new FaultException(faute));
+            string texte = GetAAT.GetMessageFault(Faute("<code>M12</code>"));
 
             Assert.Contains("CODE NAME        : Sender", texte);
             Assert.Contains("Motif refusé", texte);
             Assert.Contains("code: M12", texte);
+
+            texte = GetAAT.GetMessageFault(Faute("<type_erreur><code>M12</code></type_erreur> <type_erreur><code>M13</code></type_erreur>"));
+            Assert.Contains("type_erreur: <code>M12</code> | <code>M13</code>", texte);
         }
+
+        static FaultException Faute(string detail) => new FaultException(MessageFault.CreateFault(Message.CreateMessage(XmlReader.Create(new StringReader(
+            "<s:Envelope xmlns:s='http://www.w3.org/2003/05/soap-envelope'><s:Body><s:Fault><s:Code><s:Value>s:Sender</s:Value></s:Code>" +
+            "<s:Reason><s:Text xml:lang='fr'>Motif refusé</s:Text></s:Reason><s:Detail>" + detail + "</s:Detail></s:Fault></s:Body></s:Envelope>")),
+            65536, MessageVersion.Soap12WSAddressing10), 65536));
     }
 }
