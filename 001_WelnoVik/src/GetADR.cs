@@ -251,8 +251,8 @@ namespace WelnoVik
                     {
                         XmlElement ele = mf.GetDetail<XmlElement>();
                         // The first attribute's text is taken as the error code. A detail with no
-                        // attributes throws here.
-                        var localmsgerr = ele.Attributes[0].FirstChild.InnerText;
+                        // attributes has no error code.
+                        var localmsgerr = ele.Attributes.Count > 0 ? ele.Attributes[0].FirstChild.InnerText : null;
                         // For "desir_530", the detail text is returned instead of the fault code
                         // and reason.
                         if (localmsgerr == "desir_530")
@@ -267,8 +267,8 @@ namespace WelnoVik
                         }
                     }
 
-                    // Assumes the fault has a SubCode; a fault without one throws here.
-                    String str =faultex.Code.SubCode.Name + ";" + faultex.Reason.ToString()  + ";";
+                    // Uses the SubCode name when there is one, else the code name.
+                    String str =(faultex.Code.SubCode != null ? faultex.Code.SubCode.Name : faultex.Code.Name) + ";" + faultex.Reason.ToString()  + ";";
                     sw.Write(str);
                     sw.Flush();
                     sw.Close();
