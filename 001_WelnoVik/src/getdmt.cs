@@ -133,17 +133,16 @@ namespace WelnoVik
 				{
 					while (!reader.EOF)
 					{
-						if (reader.NodeType != XmlNodeType.EndElement)
+						if (reader.NodeType == XmlNodeType.Element)
 						{
 							string localName = reader.LocalName;
-							string value = reader.ReadElementString();
-							// Add throws ArgumentException when a detail element name repeats, and
-							// nothing here catches it.
-							details.Add(localName, value);
+							// Read whole, so nested content is kept as text; a repeated name joins its values.
+							string value = reader.ReadInnerXml();
+							details[localName] = details.ContainsKey(localName) ? details[localName] + " | " + value : value;
 						}
 						else
 						{
-							reader.ReadEndElement();
+							reader.Read();
 						}
 					}
 				}
@@ -352,12 +351,11 @@ namespace WelnoVik
 					System.ServiceModel.Channels.MessageFault msgFault = faultException.CreateMessageFault();
 					if (msgFault.HasDetail) {
 						XmlElement de = msgFault.GetDetail<XmlElement>();
-						// Expects the detail element to have at least one attribute and reads the
-						// text of that attribute's first child.
-						SoapExceptionDetails = "\nDétail :\n" + de.Attributes[0].FirstChild.InnerText + "\n" + de.InnerText+";";
+						// Reads the text of the detail element's first attribute when it has one.
+						SoapExceptionDetails = "\nDétail :\n" + (de.Attributes.Count > 0 ? de.Attributes[0].FirstChild.InnerText : "") + "\n" + de.InnerText+";";
 					}
 
-					string exString = faultException.Code.SubCode.Name+';'+ faultException.Reason.ToString() + SoapExceptionDetails+';';
+					string exString = (faultException.Code.SubCode != null ? faultException.Code.SubCode.Name : faultException.Code.Name)+';'+ faultException.Reason.ToString() + SoapExceptionDetails+';';
 					rep.Write(exString);
 					rep.Flush();
 					rep.Close();
