@@ -277,8 +277,10 @@ namespace WelnoVik
                     xfluxinsversantretourne.Serialize(ffluxinsversantretourne, fluxinsversantretourne);
                     ffluxinsversantretourne.Dispose();
 
-                    // INDIVIDU is not checked for null here. A null makes this throw, and the
-                    // catch below reports it as "NOK;EXCEPTION;…".
+                    // No individual found gives "OK;CodeCR;LibelleCR;", as in the branch above.
+                    if (fluxinsversantretourne.INDIVIDU == null) {
+                        return "OK;" + fluxinsversantretourne.CR.CodeCR + ";" + fluxinsversantretourne.CR.LibelleCR + ";";
+                    }
                     return
                         fluxinsversantretourne.CR.LibelleCR + ";"+fluxinsversantretourne.INDIVIDU.INSACTIF.IdIndividu.NumIdentifiant + ";" +
                         fluxinsversantretourne.INDIVIDU.INSACTIF.IdIndividu.Cle + ";" + fluxinsversantretourne.INDIVIDU.INSACTIF.OID + ";"; 

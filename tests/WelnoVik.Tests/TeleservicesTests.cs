@@ -192,6 +192,8 @@ namespace WelnoVik.Tests
                 GetINSI.demandefluxINS(true, "E", new INSI.ContexteBAM(), reponse, false, "", "guid", "DUPONT;Jean;1985-05-15;M;75056", "12345678;80"));
             Assert.Equal("OK;2920269456789;44;1.2.250.1.213.1.4.8;",
                 GetINSI.demandefluxINS(false, "E", new INSI.ContexteBAM(), reponse, false, "VIT001", "guid", "MARTIN;1992-02-12;1;2920269456789;;", "12345678;80"));
+            Assert.Equal("OK;01;Aucune identité trouvée;",
+                GetINSI.demandefluxINS(false, "E", new INSI.ContexteBAM(), reponse, false, "VIT001", "guid", "MARTIN;1992-02-12;1;2920269456780;;", "12345678;80"));
         }
 
         [Fact]
