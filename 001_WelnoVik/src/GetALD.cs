@@ -160,14 +160,12 @@ namespace WelnoVik
                         if (mf.HasDetail)
                         {
                             XmlElement ele = mf.GetDetail<XmlElement>();
-                            // The detail is added to the reason text. Without an attribute on the
-                            // detail, this throws and the outer catch returns the message.
-                            msgerr = "\nDétail :\n" + ele.Attributes[0].FirstChild.InnerText + "\n" + ele.InnerText + ";";
+                            // The detail is added to the reason text, with its first attribute when it has one.
+                            msgerr = "\nDétail :\n" + (ele.Attributes.Count > 0 ? ele.Attributes[0].FirstChild.InnerText : "") + "\n" + ele.InnerText + ";";
                         }
 
-                        // Assumes the fault has a SubCode; if it is missing, the outer catch
-                        // handles the error.
-                        String str = faultex.Code.SubCode.Name + ";" + faultex.Reason.ToString() + msgerr + ";";
+                        // Uses the SubCode name when there is one, else the code name.
+                        String str = (faultex.Code.SubCode != null ? faultex.Code.SubCode.Name : faultex.Code.Name) + ";" + faultex.Reason.ToString() + msgerr + ";";
                         sw.Write(str);
                         sw.Flush();
                         sw.Close();
