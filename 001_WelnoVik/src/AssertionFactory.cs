@@ -175,7 +175,7 @@ namespace WelnoVik
                 // Holds the serial supplied at construction so a card swapped since then is
                 // detected after the call.
                 string ancienNumSerieVitale = numSerieVitale;
-                UInt16 rc = MICA.AssertionVitale(ressourceVitale, ressourceCPS, (string)null, (List<T_Attribute>)null,
+                UInt16 rc = MICA.AssertionVitale(ressourceVitale, ressourceCPS, null, null,
                       out assertion, out tailleAssertion, ref numSerieVitale);
                 Console.WriteLine("Assertion Vitale, rc={0:X4}, longueur={1}, assertion= {2}",
                     rc, tailleAssertion, assertion);

@@ -176,7 +176,7 @@ namespace WelnoVik
             }
             catch (Exception ex)
             {
-                return "NOK;" + ex.Message.ToString() + ";;";
+                return "NOK;" + ex.Message + ";;";
             }
             XmlSerializer reponseserializer = new XmlSerializer(typeof(GetVersionsReferentielResponse));
             FileStream reponsefs = new FileStream(fichierreponse, FileMode.Create);

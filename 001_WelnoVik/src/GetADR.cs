@@ -231,7 +231,7 @@ namespace WelnoVik
 
             try
             {
-                retourreptype = (Reponse_SE_INFO_ADR)proxyobject.acquerirLesDroits(secuheadertype, ctxlps, messageID, ctxbam, reqadr);
+                retourreptype = proxyobject.acquerirLesDroits(secuheadertype, ctxlps, messageID, ctxbam, reqadr);
             }
             catch (AssertionException ex)
             {

@@ -109,7 +109,7 @@ namespace WelnoVik
             catch (Exception error)
             {
                 // The error is shown in a message box and the method returns null.
-                MessageBox.Show(error.Message.ToString(), "GetCESIorAMX_Certificate");
+                MessageBox.Show(error.Message, "GetCESIorAMX_Certificate");
             }
             finally
             {

@@ -468,7 +468,7 @@ namespace WelnoVik
             }
             catch (Exception e)
             {
-                return e.Message.ToString();
+                return e.Message;
             }
 
 

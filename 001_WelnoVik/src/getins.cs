@@ -238,7 +238,7 @@ namespace WelnoVik
                 } catch (Exception ex)
                 {
                     // Unlike the other statuses, this one has no trailing ';'.
-                    return @"NOK;EXCEPTION;"+ex.Message.ToString();
+                    return @"NOK;EXCEPTION;"+ex.Message;
                 }
 
 
@@ -291,7 +291,7 @@ namespace WelnoVik
                 }
                 catch (Exception ex)
                 {
-                    return @"NOK;EXCEPTION;" + ex.Message.ToString();
+                    return @"NOK;EXCEPTION;" + ex.Message;
                 }
 
             }
