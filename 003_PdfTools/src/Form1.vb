@@ -6,11 +6,12 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
+        Dim jpg As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance("C:\CALNEVAN\14GALRILIO\PDF\Image 006.jpg")
+
         Dim document As Document = New Document()
-        Dim writer As PdfWriter = PdfWriter.GetInstance(document, New FileStream("C:\CALNEVAN\14GALRILIO\PDF\test.pdf", FileMode.Append))
+        Dim writer As PdfWriter = PdfWriter.GetInstance(document, New FileStream("C:\CALNEVAN\14GALRILIO\PDF\test.pdf", FileMode.Create))
         document.Open()
 
-        Dim jpg As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance("C:\CALNEVAN\14GALRILIO\PDF\Image 006.jpg")
         ' ScaleToFit keeps the aspect ratio inside a 500 by 250 box, so a 1000 by 1000 image ends
         ' up 250 by 250.
         jpg.ScaleToFit(500, 250)
