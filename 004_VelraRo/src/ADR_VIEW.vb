@@ -78,12 +78,11 @@ Public Class ADR_VIEW
             Select Case B6(1)
                 Case "Present", "Identique"
 
-                Case "Absent"
+                Case "Absent", "Different"
                     ' When PasDeCarteVitale is set, a missing Vitale card is accepted.
-                    If PasDeCarteVitale Then
+                    If B6(1) = "Absent" AndAlso PasDeCarteVitale Then
                         Return (-1)
                     End If
-                Case "Different"
                     If B6(1) = "Absent" Then
                         msg = "Attention la carte Vitale est absente du lecteur !"
                     Else
@@ -133,8 +132,12 @@ Public Class ADR_VIEW
 
         Dim serializer As New XmlSerializer(GetType(WelnoVik.ServiceADR.Reponse_SE_INFO_ADR))
         Dim filestream As FileStream = New FileStream(FichierEntree, FileMode.Open)
-        Dim RetourBE As WelnoVik.ServiceADR.Reponse_SE_INFO_ADR = serializer.Deserialize(filestream)
-        filestream.Dispose()
+        Dim RetourBE As WelnoVik.ServiceADR.Reponse_SE_INFO_ADR
+        Try
+            RetourBE = serializer.Deserialize(filestream)
+        Finally
+            filestream.Dispose()
+        End Try
 
         Dim Xmlfile As New XmlDocument
         Dim Serialise As New XmlSerializer(GetType(WelnoVik.ServiceADR.Reponse_SE_INFO_ADR))
@@ -318,7 +321,7 @@ Public Class ADR_VIEW
                     Return ("NOK")
             End Select
         Catch ex As System.Web.Services.Protocols.SoapException
-            MsgBox(" Code erreur n° :" & ex.SubCode.Code.Name & vbCrLf & "<" & ex.Message & ">" & vbCrLf & "Opération abandonnée !", vbCritical, "Opération abandonnée !")
+            MsgBox(" Code erreur n° :" & If(ex.SubCode IsNot Nothing AndAlso ex.SubCode.Code IsNot Nothing, ex.SubCode.Code.Name, If(ex.Code IsNot Nothing, ex.Code.Name, "")) & vbCrLf & "<" & ex.Message & ">" & vbCrLf & "Opération abandonnée !", vbCritical, "Opération abandonnée !")
             Return ("NOK")
         Catch ex As Net.WebException
             MsgBox(" Code erreur n° :" & ex.Status & vbCrLf & "<" & ex.Message & ">" & vbCrLf & "Opération abandonnée !", vbCritical, "Opération abandonnée [WebException]")
@@ -334,6 +337,7 @@ Public Class ADR_VIEW
     Sub ADR_Reponse2GRP(rep As WelnoVik.ServiceADR.Reponse_SE_INFO_ADR)
         Dim i As Integer
         Dim Fichier As New StreamWriter(FichierRetour, False)
+        Try
         ' In a custom format "/" stands for the current culture's date separator, so this yields
         ' "03/02/2001" only where that separator is "/". The other dates in this file use
         ' ToShortDateString and follow the culture's whole short pattern.
@@ -558,7 +562,9 @@ Public Class ADR_VIEW
             End If
             Fichier.WriteLine("EF_ADR_004.04;" & rep.BeneficiaireDeSoins.AccidentDeTravailParDefaut.CodePresentationSupportAMO & ";EF_ADR_004.04;")
         End If
-        Fichier.Close()
+        Finally
+            Fichier.Close()
+        End Try
 
     End Sub
 
@@ -602,10 +608,10 @@ Public Class ADR_VIEW
                             ReponseADR.CompteRendu = New WelnoVik.ServiceADR.CompteRendu_SE_INFO_ADR
                         Case "BeneficiaireDeSoins"
                             ReponseADR.BeneficiaireDeSoins = New WelnoVik.ServiceADR.BeneficiaireDeSoins_SE_INFO_ADR
-                            ' Capacities are fixed: 3 PeriodesDroitsAMO, 7
+                            ' The initial capacities are 3 PeriodesDroitsAMO, 7
                             ' PeriodesDeCodeCouverture and 2 AccidentDeTravailDeclare (upper
-                            ' bounds 2, 6 and 1). One more element than that raises
-                            ' IndexOutOfRangeException. A second BeneficiaireDeSoins element
+                            ' bounds 2, 6 and 1). Each array grows when a further element
+                            ' appears. A second BeneficiaireDeSoins element
                             ' starts everything over with new arrays.
                             ReDim ReponseADR.BeneficiaireDeSoins.PeriodesDroitsAMO(2)
                             ReDim ReponseADR.BeneficiaireDeSoins.PeriodesDeCodeCouverture(6)
@@ -638,13 +644,16 @@ Public Class ADR_VIEW
                             ReponseADR.BeneficiaireDeSoins.SituationParticuliere = New WelnoVik.ServiceADR.SituationParticuliere_SE_INFO_ADR
                         Case "PeriodesDroitsAMO"
                             IgroundPeriodesDroitsAMO += 1
+                            If IgroundPeriodesDroitsAMO > UBound(ReponseADR.BeneficiaireDeSoins.PeriodesDroitsAMO) Then ReDim Preserve ReponseADR.BeneficiaireDeSoins.PeriodesDroitsAMO(IgroundPeriodesDroitsAMO)
                             ReponseADR.BeneficiaireDeSoins.PeriodesDroitsAMO(IgroundPeriodesDroitsAMO) = New WelnoVik.ServiceADR.PeriodesDroitsAMO_SE_INFO_ADR
                         Case "PeriodesDeCodeCouverture"
                             IgroundPeriodesDeCodeCouverture += 1
+                            If IgroundPeriodesDeCodeCouverture > UBound(ReponseADR.BeneficiaireDeSoins.PeriodesDeCodeCouverture) Then ReDim Preserve ReponseADR.BeneficiaireDeSoins.PeriodesDeCodeCouverture(IgroundPeriodesDeCodeCouverture)
                             ReponseADR.BeneficiaireDeSoins.PeriodesDeCodeCouverture(IgroundPeriodesDeCodeCouverture) = New WelnoVik.ServiceADR.PeriodesDeDroitsCouverture_SE_INFO_ADR
                         Case "AccidentDetravailDeclare"
                             AssureOuBenef = "AccidentDeTavailDeclare"
                             IgroundAccidentDeTravailDeclare += 1
+                            If IgroundAccidentDeTravailDeclare > UBound(ReponseADR.BeneficiaireDeSoins.AccidentDeTravailDeclare) Then ReDim Preserve ReponseADR.BeneficiaireDeSoins.AccidentDeTravailDeclare(IgroundAccidentDeTravailDeclare)
                             ReponseADR.BeneficiaireDeSoins.AccidentDeTravailDeclare(IgroundAccidentDeTravailDeclare) = New WelnoVik.ServiceADR.AccidentDeTravailDeclare_SE_INFO_ADR
                         Case "OrganismeComplementaire"
                             ReponseADR.BeneficiaireDeSoins.OrganismeComplementaire = New WelnoVik.ServiceADR.OrganismeComplementaire_SE_INFO_ADR
@@ -671,7 +680,7 @@ Public Class ADR_VIEW
                             ReponseADR.CompteRendu.CodeduDiagnostic = reader.Value
                         Case "LibelleduDiagnostic"
                             ReponseADR.CompteRendu.LibelleduDiagnostic = reader.Value
-                        Case "NomUsel"
+                        Case "NomUsuel"
                             ReponseADR.BeneficiaireDeSoins.NomUsuel = reader.Value
                         Case "NomdeFamille"
                             ReponseADR.BeneficiaireDeSoins.NomdeFamille = reader.Value
@@ -765,7 +774,7 @@ Public Class ADR_VIEW
                         Case "DatedeDebutdelaSituationParticuliere"
                             ReponseADR.BeneficiaireDeSoins.SituationParticuliere.DatedeDebutdelaSituationParticuliere = reader.Value
                             ReponseADR.BeneficiaireDeSoins.SituationParticuliere.DatedeDebutdelaSituationParticuliereSpecified = True
-                        Case "DatedeFindelaSituationParticiliere"
+                        Case "DatedeFindelaSituationParticuliere"
                             ReponseADR.BeneficiaireDeSoins.SituationParticuliere.DatedeFindelaSituationParticuliere = reader.Value
                             ReponseADR.BeneficiaireDeSoins.SituationParticuliere.DatedeFindelaSituationParticuliereSpecified = True
                         Case "CodeSupportSituationParticuliere"
@@ -877,8 +886,11 @@ Public Class ADR_VIEW
         If Not IsCNDA Then
             Dim serializer As New XmlSerializer(GetType(WelnoVik.ServiceADR.Reponse_SE_INFO_ADR))
             Dim filestream As FileStream = New FileStream(FichierXML, FileMode.Open)
-            ReponseADR = serializer.Deserialize(filestream)
-            filestream.Dispose()
+            Try
+                ReponseADR = serializer.Deserialize(filestream)
+            Finally
+                filestream.Dispose()
+            End Try
         Else
             ReponseADR = ADR_FluxCNDA(FichierXML)
         End If
