@@ -79,6 +79,7 @@ Public Class Form1
             ' exist. That failure lands in the Catch.
             Store.Open(OpenFlags.OpenExistingOnly)
             vcoll1 = Store.Certificates
+            Store.Close()
             Select Case Mode
                 Case "T"
                     Select Case Purpose
@@ -242,11 +243,11 @@ Public Class Form1
         szDemande.donneesVitale.beneficiaire.identite.nomDetaille.nomUsuel = szBLOC104(2)
         szDemande.donneesVitale.beneficiaire.identite.nomDetaille.prenom = szBLOC104(3)
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie = New DMTV3.type_NIRcertifie
-        szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.dateCertification = New Date(2007, 6, 7)
+        szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.dateCertification = New Date(CInt(Strings.Left(szBLOC104(11), 4)), CInt(Mid(szBLOC104(11), 5, 2)), CInt(Mid(szBLOC104(11), 7, 2)))
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.cle = szBLOC104(10)
         szDemande.donneesVitale.beneficiaire.identite.NIRcertifie.Value = szBLOC104(9)
         szDemande.donneesVitale.beneficiaire.identite.dateNaissance = New DMTV3.type_naissance
-        szDemande.donneesVitale.beneficiaire.identite.dateNaissance.Value = "1950-19-01"
+        szDemande.donneesVitale.beneficiaire.identite.dateNaissance.Value = Strings.Left(szBLOC104(12), 4) & "-" & Mid(szBLOC104(12), 5, 2) & "-" & Mid(szBLOC104(12), 7, 2)
         szDemande.donneesVitale.beneficiaire.identite.dateNaissance.rang = szBLOC104(13)
 
 
@@ -304,6 +305,7 @@ Public Class Form1
         ' ServicePointManager.SecurityProtocol is process-wide, so TLS 1.2 also applies to every
         ' later request from this process. It has to be set before the service call opens its
         ' connection.
+        If szCertif Is Nothing Then Return ("NOK")
         szRepHistorique.ClientCertificates.Add(szCertif)
         szRepHistorique.donneesClient = dataclient
         szRepHistorique.donneesVitale = szDemande.donneesVitale
@@ -469,6 +471,7 @@ Public Class Form1
         szCertif = GetCPSCertificatPurPose("T", "AUTH") 'Certificat porteur de la CPS pour l'authentification
         Dim szRepHPM As New DMTITest.TeledeclarerMT
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
+        If szCertif Is Nothing Then Return ("NOK")
         szRepHPM.ClientCertificates.Add(szCertif)
         szRepHPM.donneesClient = dataclient
         szRepHPM.donneesVitale = szDemande.donneesVitale
@@ -607,6 +610,7 @@ Public Class Form1
         colNexte = ""
         Where.Items.Clear()
         LesDurees = CType(serializer.Deserialize(fs), GetDureesIndicativesResponse)
+        fs.Close()
         Dim Elm As TypeCritere
         Dim curColPos As TypeCritere
         Dim Valeurs() As String
@@ -617,9 +621,11 @@ Public Class Form1
                 ' Each first-level criterion must have children here, because Length on a Nothing
                 ' Critere raises NullReferenceException.
                 For Each Elm In un.Critere
+                    Dim RowBase As Integer = DtDure.Rows.Count
 
                     ' First pass: one row per child criterion, in order. The second pass addresses
-                    ' rows by this same index, so the two loops must keep the same order.
+                    ' rows by this same index, offset by the rows already present, so the two loops
+                    ' must keep the same order.
                     For In1 = 0 To Elm.Critere.Length - 1
                         DtDure.Rows.Add(ParcoursCritere(Elm.Critere(In1)))
                         Where.Items.Add(New ValueDescriptionPair(Elm.Critere(In1).Text, Elm.Critere(In1).Text))
@@ -652,7 +658,7 @@ Public Class Form1
                                 ColIn = DtDure.Columns.Count - 1
                             End If
 
-                            DtDure.Rows(In1)(ColIn) = Valeurs(In2)
+                            DtDure.Rows(RowBase + In1)(ColIn) = Valeurs(In2)
                         Next
 
                     Next
@@ -773,9 +779,8 @@ Public Class Form1
     End Function
     ''' <summary>
     ''' Lists durations as Duree &amp; Unite followed by ";", so 7 and "jours" give "7jours;". This
-    ''' walk must match ParcoursColonnesDuree step for step, including where a result replaces
-    ''' rather than appends. If they differ, Charger_Durees pairs durations with the wrong column
-    ''' names.
+    ''' walk must match ParcoursColonnesDuree step for step. If they differ, Charger_Durees pairs
+    ''' durations with the wrong column names.
     ''' </summary>
     Function ParcoursDuree(it As TypeCritere) As String
         Dim value As String = ""
@@ -786,7 +791,7 @@ Public Class Form1
 
                 For i As Integer = 0 To ch.Critere.Length - 1
                     If ch.Critere(i).DureeIndicative Is Nothing Then
-                        value = ParcoursDuree(ch.Critere(i))
+                        value = value & ParcoursDuree(ch.Critere(i))
                     Else
                         value = value & ch.Critere(i).DureeIndicative.Duree & ch.Critere(i).DureeIndicative.Unite & ";"
                     End If
@@ -812,7 +817,7 @@ Public Class Form1
 
                 For i As Integer = 0 To ch.Critere.Length - 1
                     If ch.Critere(i).DureeIndicative Is Nothing Then
-                        value = ParcoursColonnesDuree(ch.Critere(i))
+                        value = value & ParcoursColonnesDuree(ch.Critere(i))
                     Else
                         value = value & ch.Critere(i).Text & ";"
                     End If
@@ -870,6 +875,7 @@ Public Class Form1
                 For i As Integer = 0 To ch.Critere.Length - 1
                     If ch.Critere(i).DureeIndicative Is Nothing Then
                         PositionDuree = PositionDuree(ch.Critere(i))
+                        If PositionDuree IsNot Nothing Then Return PositionDuree
                     Else
                         PositionDuree = ch.Critere(i)
                         Return PositionDuree
@@ -1045,10 +1051,10 @@ Public Class Form1
                         Case "BeneficiaireDeSoins"
                             Inf_ADR_Valide.BeneficiaireDeSoins = New WelnoVik.ServiceADR.BeneficiaireDeSoins_SE_INFO_ADR
 
-                            ' The capacities are fixed at 3 PeriodesDroitsAMO, 7
+                            ' The initial capacities are 3 PeriodesDroitsAMO, 7
                             ' PeriodesDeCodeCouverture and 2 AccidentDeTravailDeclare, since VB
-                            ' bounds are inclusive. One more occurrence than that raises
-                            ' IndexOutOfRangeException.
+                            ' bounds are inclusive. Each array grows when a further occurrence
+                            ' appears.
                             Dim Periodes(2) As WelnoVik.ServiceADR.PeriodesDroitsAMO_SE_INFO_ADR
                             Inf_ADR_Valide.BeneficiaireDeSoins.PeriodesDroitsAMO = Periodes
                             Dim DC(6) As WelnoVik.ServiceADR.PeriodesDeDroitsCouverture_SE_INFO_ADR
@@ -1094,14 +1100,17 @@ Public Class Form1
                             Inf_ADR_Valide.BeneficiaireDeSoins.SituationParticuliere = New WelnoVik.ServiceADR.SituationParticuliere_SE_INFO_ADR
                         Case "PeriodesDroitsAMO"
                             countDate = countDate + 1
+                            If countDate > UBound(Inf_ADR_Valide.BeneficiaireDeSoins.PeriodesDroitsAMO) Then ReDim Preserve Inf_ADR_Valide.BeneficiaireDeSoins.PeriodesDroitsAMO(countDate)
                             Inf_ADR_Valide.BeneficiaireDeSoins.PeriodesDroitsAMO(countDate) = New WelnoVik.ServiceADR.PeriodesDroitsAMO_SE_INFO_ADR
 
                         Case "PeriodesDeCodeCouverture"
                             countCouverture = countCouverture + 1
+                            If countCouverture > UBound(Inf_ADR_Valide.BeneficiaireDeSoins.PeriodesDeCodeCouverture) Then ReDim Preserve Inf_ADR_Valide.BeneficiaireDeSoins.PeriodesDeCodeCouverture(countCouverture)
                             Inf_ADR_Valide.BeneficiaireDeSoins.PeriodesDeCodeCouverture(countCouverture) = New WelnoVik.ServiceADR.PeriodesDeDroitsCouverture_SE_INFO_ADR
                         Case "AccidentDetravailDeclare"
                             Comment = "AccidentDetravailDeclare"
                             CountAT = CountAT + 1
+                            If CountAT > UBound(Inf_ADR_Valide.BeneficiaireDeSoins.AccidentDeTravailDeclare) Then ReDim Preserve Inf_ADR_Valide.BeneficiaireDeSoins.AccidentDeTravailDeclare(CountAT)
                             Inf_ADR_Valide.BeneficiaireDeSoins.AccidentDeTravailDeclare(CountAT) = New WelnoVik.ServiceADR.AccidentDeTravailDeclare_SE_INFO_ADR
                         Case "OrganismeComplementaire"
                             Inf_ADR_Valide.BeneficiaireDeSoins.OrganismeComplementaire = New WelnoVik.ServiceADR.OrganismeComplementaire_SE_INFO_ADR
@@ -1136,7 +1145,7 @@ Public Class Form1
                             Inf_ADR_Valide.CompteRendu.CodeduDiagnostic = xmlfile.Value
                         Case "LibelleduDiagnostic"
                             Inf_ADR_Valide.CompteRendu.LibelleduDiagnostic = xmlfile.Value
-                        Case "NomUsel"
+                        Case "NomUsuel"
                             Inf_ADR_Valide.BeneficiaireDeSoins.NomUsuel = xmlfile.Value
                         Case "NomdeFamille"
                             Inf_ADR_Valide.BeneficiaireDeSoins.NomdeFamille = xmlfile.Value
@@ -1235,7 +1244,7 @@ Public Class Form1
                         Case "DatedeDebutdelaSituationParticuliere"
                             Inf_ADR_Valide.BeneficiaireDeSoins.SituationParticuliere.DatedeDebutdelaSituationParticuliere = xmlfile.Value
                             Inf_ADR_Valide.BeneficiaireDeSoins.SituationParticuliere.DatedeDebutdelaSituationParticuliereSpecified = True
-                        Case "DatedeFindelaSituationParticiliere"
+                        Case "DatedeFindelaSituationParticuliere"
                             Inf_ADR_Valide.BeneficiaireDeSoins.SituationParticuliere.DatedeFindelaSituationParticuliere = xmlfile.Value
                             Inf_ADR_Valide.BeneficiaireDeSoins.SituationParticuliere.DatedeFindelaSituationParticuliereSpecified = True
                         Case "CodeSupportSituationParticuliere"
@@ -1350,7 +1359,7 @@ Public Class Form1
     Friend Shared Function ReadFile(ByVal fileName As String) As Byte()
         Dim f As New FileStream(fileName, FileMode.Open, FileAccess.Read)
         Dim size As Integer = CInt(Fix(f.Length))
-        Dim data(size) As Byte
+        Dim data(size - 1) As Byte
         size = f.Read(data, 0, size)
         f.Close()
         Return data
@@ -1620,7 +1629,7 @@ Public Class Form1
         RequeteGET = urlPrincipal & "events?filter[0][field]=start_date&filter[0][value]=2020-11-25&filter[0][comp]=%3E%3D&filter[1][field]=start_date&filter[1][value]=2020-12-05&filter[1][comp]=%3C%3D&token=" & jeton
 
         RequeteGET = urlPrincipal & "events?filter[0][field]=created&filter[0][value]=2020-11-25&filter[0][comp]=%3E%3D&token=" & jeton
-        RequeteGET = urlPrincipal & "events?filter[0][field]=created&filter[0][value]=2020-11-25&filter[0][comp]=%3E%3D&filter[1][field]=modified&filter[0][value]=2020-11-25&filter[1][comp]=%3E%3D&token=" & jeton
+        RequeteGET = urlPrincipal & "events?filter[0][field]=created&filter[0][value]=2020-11-25&filter[0][comp]=%3E%3D&filter[1][field]=modified&filter[1][value]=2020-11-25&filter[1][comp]=%3E%3D&token=" & jeton
 
         strm = client.OpenRead(RequeteGET)
 
