@@ -262,12 +262,12 @@ Partial Public Class FormAAT
                 ' used instead.
                 DerniereVerifRef = Lire_Ini("AAT", "AAT_REF_DATE", AnalyseF.LastWriteTime.ToShortDateString, AppIni)
                 ' Open a file to read from .
-                Dim fs As New FileStream(FichierReferentielY, System.IO.FileMode.Open)
+                Using fs As New FileStream(FichierReferentielY, System.IO.FileMode.Open)
                 Dim Resultats As WelnoVik.ServiceAATv2.GetVersionsReferentielResponse = serializer.Deserialize(fs)
                 DerniereVerifM = Resultats.GetVersionReferentielReturn.VersionMotifs
                 DerniereVerifD = Resultats.GetVersionReferentielReturn.VersionDureesIndicatives
                 BtReferentiel.Text = "Référentiel AAT > Motifs : " & Resultats.GetVersionReferentielReturn.VersionMotifs & " / Durées :" & Resultats.GetVersionReferentielReturn.VersionDureesIndicatives & " (contrôlé le :" & DerniereVerifRef & ")"
-                fs.Close()
+                End Using
             Catch ex As Exception
             End Try
         End If
@@ -320,12 +320,13 @@ Partial Public Class FormAAT
     ''' </summary>
     Function PDF_ListChamps(PdfIn As String) As List(Of String)
         Dim liste = New List(Of String)
-        Dim pdfReader As iTextSharp.text.pdf.PdfReader = New iTextSharp.text.pdf.PdfReader(PdfIn)
+        Using pdfReader As iTextSharp.text.pdf.PdfReader = New iTextSharp.text.pdf.PdfReader(PdfIn)
         Dim fields As AcroFields = pdfReader.AcroFields
         Dim fieldKeys As ICollection(Of String) = fields.Fields.Keys
         For fld = 0 To fields.Fields.Count - 1
             liste.Add(fieldKeys(fld).ToString)
         Next
+        End Using
 
         Return liste
     End Function
