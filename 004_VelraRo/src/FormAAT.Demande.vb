@@ -380,9 +380,6 @@ Partial Public Class FormAAT
                         .Identite = Identite
                         .Identite(0) = Identite1
                 End Select
-                Dim Identite3(1) As ServiceAATv2.CodeStringQualifie_SE_AvisArretTravail
-                .Identite = Identite3
-                .Identite(0) = Identite1
 
                 TypeArret = CType(CbTypeArret.SelectedItem, ValueDescriptionPair).Value
                 ' Only a prolongation ("P") gets a Cadre. Code "8" takes its label from the
