@@ -67,10 +67,9 @@ Partial Public Class FormAAT
 
             Case "P"
 
-                ' This compares full DateTime values, time of day included, unlike the string
-                ' comparison used for "I".
-                If (Me.DTDEBUTARRET.Value > Today.AddDays(JPlus)) _
-                    Or (Me.DTDEBUTARRET.Value < Today.AddDays(JMoins)) Then
+                ' This compares the calendar day only, like the string comparison used for "I".
+                If (Me.DTDEBUTARRET.Value.Date > Today.AddDays(JPlus)) _
+                    Or (Me.DTDEBUTARRET.Value.Date < Today.AddDays(JMoins)) Then
                     ErrMsg = "Pour une prolongation d'arrêt de travail, la date du début doit celle du jour : " _
                              & Today.ToShortDateString _
                              & " !"
