@@ -26,7 +26,7 @@ Public Class FormMT
     Private NumSerieVitale As String
     Private RazCodePorteurCPS As Boolean = False
 
-    Declare Function CallWindowProc Lib "user32" Alias "CallWindowProcA" (ByVal lpPrevWndFunc As Long, ByVal hwnd As Long, ByVal Msg As Long, ByVal wParam As Long, ByVal lParam As Long) As Long
+    Declare Function CallWindowProc Lib "user32" Alias "CallWindowProcA" (ByVal lpPrevWndFunc As IntPtr, ByVal hwnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
     Declare Function SetWindowLong Lib "user32" Alias "SetWindowLongA" (ByVal hwnd As Long, ByVal nIndex As Long, ByVal dwNewLong As Long) As Long
 
     ''' <summary>
@@ -850,6 +850,7 @@ redo:
                 Objet.Close()
 
             Catch ex As Exception
+                If Objet IsNot Nothing Then Objet.Close()
                 MsgBox("Une erreur est survenue au cours de l'accès en lecture du fichier <" & FichierTexte & "> !" & vbCrLf & vbCrLf &
                         "Veuillez vérifier l'emplacement : ", MsgBoxStyle.Critical, "Erreur traitement fichier")
             End Try
@@ -1523,6 +1524,7 @@ redo:
                         resultat = collection.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindByCertificatePolicy, "1.2.250.1.71.3.7.8.1.1.2.1", False)
                 End Select
             End If
+            store.Close()
             Dim sourceCert As System.Security.Cryptography.X509Certificates.X509Certificate2
             ' An empty collection, or a Nothing left by an unknown Mode or Purpose, throws here
             ' and lands in the Catch.
@@ -1672,7 +1674,7 @@ redo:
     End Sub
     Private Sub BtLireADR_Click(sender As System.Object, e As System.EventArgs) Handles BtLireADR.Click
         'Demande ADR
-        CheckCartes(0)
+        If CheckCartes(0) = 0 Then Exit Sub
         Dim Resultat As String = LireADR("0" & Medecin_Adeli)
     End Sub
 End Class
