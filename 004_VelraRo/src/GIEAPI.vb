@@ -705,7 +705,8 @@ Module GIEAPI
         ' Values up to 127 give one character. Larger values give a first character of 128 plus
         ' the number of bytes, followed by each byte of the hexadecimal form, high byte first.
         If ANum > 127 Then
-            QNum = Format(Hex(ANum), "00")
+            QNum = Hex(ANum)
+            If Len(QNum) Mod 2 = 1 Then QNum = "0" & QNum
             Bid = Chr(128 + Len(QNum) / 2)
             For I = 1 To Len(QNum) / 2
                 Bid += Chr(CShort("&h" & Mid(QNum, 1 + (I - 1) * 2, 2)))
@@ -859,9 +860,9 @@ Module GIEAPI
             F = FreeFile()
             FileOpen(F, My.Application.Info.DirectoryPath + "\Trace\" & Format(Now, "yyyyMMdd") & ".log", OpenMode.Append)
             If Action <> "" Then
-                PrintLine(F, Format(Now, "hh:mm") & vbTab & Action & vbTab & Info)
+                PrintLine(F, Format(Now, "HH:mm") & vbTab & Action & vbTab & Info)
             Else
-                PrintLine(F, Format(Now, "hh:mm") & vbTab & Info)
+                PrintLine(F, Format(Now, "HH:mm") & vbTab & Info)
             End If
             FileClose(F)
         End If
@@ -894,13 +895,13 @@ Module GIEAPI
         CurChamp = 0
 trt:
         ' A nonzero return is treated as a full buffer: the size grows by one byte, the buffer is
-        ' resized and the add is tried again. There is no retry limit, so the call returns only
-        ' once the add succeeds.
+        ' resized and the add is tried again. The add is retried only while the resize succeeds,
+        ' so a refused resize ends the call.
         Ax = SGD_AjouterGroupe(LaSession140, NbGroupe)
         If Ax Then
             TailleFSE += 1
             Ax = SGD_RedimensionnerBuffer(LaSession140, TailleFSE)
-            GoTo trt
+            If Ax = 0 Then GoTo trt
         End If
     End Sub
     Public Sub Trace_FermerGroupe(ByRef Fic As String)
@@ -948,12 +949,12 @@ trt:
             FileClose(F)
         End If
 trt:
-        ' Same unbounded grow-and-retry as in Trace_AjouterGroupe.
+        ' Same grow-and-retry as in Trace_AjouterGroupe.
         Ax = SGD_AjouterChampBin(LaSession140, Valeur, Taille)
         If Ax Then
             TailleFSE += 1
             Ax = SGD_RedimensionnerBuffer(LaSession140, TailleFSE)
-            GoTo trt
+            If Ax = 0 Then GoTo trt
         End If
 
     End Sub
@@ -980,12 +981,12 @@ trt:
 
         End If
 trt:
-        ' Same unbounded grow-and-retry as in Trace_AjouterGroupe.
+        ' Same grow-and-retry as in Trace_AjouterGroupe.
         Ax = SGD_AjouterChamp(LaSession140, Valeur)
         If Ax Then
             TailleFSE += 1
             Ax = SGD_RedimensionnerBuffer(LaSession140, TailleFSE)
-            GoTo trt
+            If Ax = 0 Then GoTo trt
         End If
     End Sub
 End Module
