@@ -111,8 +111,8 @@ Module Globales
 
         Dim sRTF, sColor As String
         Dim Originalfont As Font = txtRTF.SelectionFont
-        Dim StartPos, EndPos, DeBalise, FiBalise, NewLen, LBalise As Short
-        Dim iDeb, iFin, lenDeb, lenFin As Short
+        Dim StartPos, EndPos, DeBalise, FiBalise, NewLen, LBalise As Integer
+        Dim iDeb, iFin, lenDeb, lenFin As Integer
         Dim Count As Short
         Dim i As Short
         'Gestion generique
@@ -137,6 +137,7 @@ Module Globales
                 If iDeb = 0 Then Exit Do
 
                 iFin = InStr(iDeb, .Text, sColor)
+                If iFin = 0 Then Exit Do
                 S = Mid(.Text, iDeb + lenDeb, InStr(iDeb + lenDeb, .Text, ">") - (iDeb + lenDeb))
                 LBalise = Len(sRTF & S & ">")
                 NewLen = iFin - LBalise - iDeb
@@ -177,6 +178,7 @@ Module Globales
                 If iDeb = 0 Then Exit Do
 
                 iFin = InStr(iDeb, .Text, sColor)
+                If iFin = 0 Then Exit Do
                 S = Mid(.Text, iDeb + lenDeb, InStr(iDeb + lenDeb, .Text, ">") - (iDeb + lenDeb))
                 LBalise = Len(sRTF & S & ">")
                 NewLen = iFin - LBalise - iDeb
@@ -211,6 +213,7 @@ Module Globales
                 If StartPos = 0 Then Exit Do
 
                 EndPos = InStr(StartPos, .Text, sColor)
+                If EndPos = 0 Then Exit Do
                 'Mem.Color du Type (COLOR="&H...&;">)
                 S = Mid(.Text, StartPos + DeBalise, InStr(StartPos + DeBalise, .Text, ">") - (StartPos + DeBalise))
                 LBalise = Len(sRTF & S & ">")
@@ -247,6 +250,7 @@ Module Globales
                 If StartPos = 0 Then Exit Do
 
                 EndPos = InStr(StartPos, .Text, sColor)
+                If EndPos = 0 Then Exit Do
                 'Mem.Position du Type (ALIGN="&H...&;">)
                 S = Mid(.Text, StartPos + DeBalise, InStr(StartPos + DeBalise, .Text, ">") - (StartPos + DeBalise))
                 LBalise = Len(sRTF & S & ">")
@@ -294,6 +298,7 @@ Module Globales
                     If StartPos = 0 Then Exit Do
 
                     EndPos = InStr(StartPos, .Text, sRTF)
+                    If EndPos = 0 Then Exit Do
 
                     LBalise = Len(S)
                     NewLen = EndPos - LBalise - StartPos
@@ -308,16 +313,17 @@ Module Globales
 
                     'Mem.En cours de la Font
                     stylefont = .Font.Style
+                    stylefont = .SelectionFont.Style
 
                     Select Case i
                         Case 0
-                            stylefont = FontStyle.Bold
+                            stylefont = stylefont Or FontStyle.Bold
                         Case 1
-                            stylefont = FontStyle.Underline
+                            stylefont = stylefont Or FontStyle.Underline
                         Case 2
-                            stylefont = FontStyle.Italic
+                            stylefont = stylefont Or FontStyle.Italic
                         Case 3
-                            stylefont = FontStyle.Strikeout
+                            stylefont = stylefont Or FontStyle.Strikeout
                         Case 4 : .SelectionBullet = True
                     End Select
                     txtRTF.SelectionFont = New Font(Originalfont.FontFamily, Originalfont.Size, stylefont)
@@ -362,7 +368,7 @@ Module Globales
         Dim lu As Date
         Dim s As IO.Stream
 
-        request_url = _url & "token?login=" & _login & "&pwd=" & passwordEncryptSHA(_pwd) & "&api_id=" & api_id & "&api_key=" & api_key
+        request_url = _url & "token?login=" & Uri.EscapeDataString(_login) & "&pwd=" & passwordEncryptSHA(_pwd) & "&api_id=" & api_id & "&api_key=" & api_key
         '------param pour le passage https ------------------------------------------
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         System.Net.ServicePointManager.ServerCertificateValidationCallback = AddressOf AcceptAllCertifications
