@@ -496,7 +496,7 @@ Module SVJob
                 If Not (Val(DateConsult) - Val(DateDebut) < 0) And Not (Val(DateConsult) - Val(DateFin) > 0) Then
                     Trouve = True
                 ElseIf Dtprescrip <> "" And Not Trouve Then
-                    DatePrescrip = Format(Dtprescrip, "yyyymmdd")
+                    DatePrescrip = Format(CDate(Dtprescrip), "yyyyMMdd")
                     If Not (Val(DatePrescrip) - Val(DateDebut) < 0) And Not (Val(DatePrescrip) - Val(DateFin) > 0) Then
                         Trouve = True
                     End If
@@ -524,7 +524,7 @@ Module SVJob
                     Exit For
                 End If
                 If Dtprescrip <> "" And Not Trouve Then
-                    DatePrescrip = Format(Dtprescrip, "yyyymmdd")
+                    DatePrescrip = Format(CDate(Dtprescrip), "yyyyMMdd")
                     If Not (Val(DatePrescrip) - Val(DateDebut) < 0) And Not (Val(DatePrescrip) - Val(DateFin) > 0) Then
                         Trouve = True
                         Exit For
@@ -631,7 +631,7 @@ Module SVJob
                     MsgBox("En l'absence de Carte CPS, certaines informations de la carte Vitale ne sont pas disponibles (code situation, périodes de couverture, code ald) !", MsgBoxStyle.Information, "Information")
                     CodeErreur = 0
                 Case Else
-                    If CodeErreur <> 0 Then
+                    If CodeErreur = 61474 Then
                         ErreurSV_Msg(CodeErreur, NomFonction & " :")
                     End If
             End Select
@@ -894,9 +894,9 @@ Module SVJob
 ' The GoTo jumps land here, so the session is released when the list ends early too.
 FinLecture:
         Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
-        ' Zero here is read as a full table of 19, since NbBenef is only set when a beneficiary
-        ' cannot be read.
-        If NbBenef = 0 Then
+        ' Zero here is read as a full table of 19 only when all 19 beneficiaries were read, since
+        ' NbBenef is only set when a beneficiary cannot be read.
+        If NbBenef = 0 And NumBenef > 19 Then
             NbBenef = 19
         End If
         SVPeriodeVitale = CodeErreur
@@ -978,6 +978,7 @@ FinLecture:
                             ' CPS.
                             InitSesam = -2
                             CPSACTIVE.CPSOk = 0
+                            Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
                             Exit Function
                         End If
                     End If
@@ -1008,6 +1009,7 @@ FinLecture:
             ' Any other code, or too many retries, ends with 0 and CPSOk 0.
             InitSesam = 0
             CPSACTIVE.CPSOk = 0
+            Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
             Exit Function
         Loop
         ' When CpE is positive the card blocks are not read, and CPSOk and the result are set to
@@ -1015,6 +1017,7 @@ FinLecture:
         If Globales.MySession.CpE > 0 Then
             CPSACTIVE.CPSOk = True
             InitSesam = True
+            Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
         Else
             LReply.Text = "Identification CPS..."
             LReply.Refresh()
@@ -1091,6 +1094,7 @@ FinLecture:
                     End If
             End Select
             InitCPS = 0
+            Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
             Exit Function
         Loop
         LReply.Text = "Identification CPS..."
