@@ -103,7 +103,7 @@ Partial Module SVSRT
                             End If
                             TotalForce = TotalForce + 1
                             br = SGD_AjouterGroupe(LaSession140, 3530)
-                            br = SGD_AjouterChamp(LaSession140, Trim(RTrim(TabCCAM.NumP)))
+                            br = SGD_AjouterChamp(LaSession140, Format(CurNumP, "0"))
                             br = SGD_AjouterChamp(LaSession140, PX)
                         Loop
                     End If
