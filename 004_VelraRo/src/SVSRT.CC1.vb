@@ -62,7 +62,7 @@ Partial Module SVSRT
                 tabmess(ind1 + 1) = vfct1110.Ct2100.CellText(ind1, 1)
                 ' The date of service goes out as 8 digits in yyyymmdd form followed by "0000",
                 ' making 12 characters.
-                Code_Erreur = SGD_AjouterChamp(LaSession140, Format(Trim(vfct1110.CtPrestation.CellText(ind1, 1)), "yyyymmdd") & "0000")
+                Code_Erreur = SGD_AjouterChamp(LaSession140, Format(CDate(Trim(vfct1110.CtPrestation.CellText(ind1, 1))), "yyyyMMdd") & "0000")
                 Code_Erreur = SGD_AjouterChamp(LaSession140, vfct1110.Ct2100.CellText(ind1, 1))
                 Code_Erreur = SGD_AjouterChamp(LaSession140, vfct1110.Ct2100.CellText(ind1, 3))
                 Code_Erreur = SGD_AjouterChamp(LaSession140, Trim(CPSACTIVE.NUMIDENT))
@@ -172,7 +172,7 @@ Partial Module SVSRT
                 ' Without entry mode the result is returned without showing the screen.
                 If WithSaisie Then
                     With Ecran_associations
-                        MaClefRes = Format(vfct1110.DT1(1).Value, "yyyymmdd")
+                        MaClefRes = Format(vfct1110.DT1(1).Value, "yyyyMMdd")
                         Call CC1_Liste(MaClefRes, .CbAssociation)
                         If NbCodeANPS Then .CbAssociation.AddItem("  - Association prévue", 0)
                         For ind1 = 0 To vfct1110.Ct2100.ListCount - 1
@@ -260,12 +260,13 @@ TerminerCc1Recommencer:
                         ' saisie RC et association non prévues
                         For ind1 = 0 To Ecran_associations.CtPrestation.ListCount - 1
                             Idem = Ecran_associations.CtPrestation.ListData(ind1)
-                            temp = Left(Ecran_associations.CtPrestation.CellText(ind1, 8), 1)
+                            temp = Trim(Left(Ecran_associations.CtPrestation.CellText(ind1, 8), 1))
                             vfct1110.Ct2100.CellText(Idem, 9) = temp
                             Leresultat = vfct1110.Ct2100.CellText(Idem, 13)
-                            ' Earlier CC1 markers are cleared before the line is checked again.
+                            ' Earlier CC1 markers are cleared before the line is checked again,
+                            ' unless the count error above was forced.
                             ' They are added back only if the error is forced again.
-                            Leresultat = Replace(Leresultat, "CC1/", "")
+                            If NbCodeAP = NbCodeANPS Then Leresultat = Replace(Leresultat, "CC1/", "")
                             vfct1110.Ct2100.CellText(Idem, 13) = Leresultat
                             ' With more than 4 procedures every line needs a code. This error
                             ' cannot be forced, so the screen reopens.
