@@ -325,7 +325,7 @@ Partial Module SVSRT
                     retour = SGD_AjouterChamp(LaSession140, Format(x + 1, "0"))
                     Presta(x + 1) = Actes.Ct2100.CellText(x, 1)
                     ' The date is sent as yyyymmdd followed by "0000" for the hour and minutes.
-                    retour = SGD_AjouterChamp(LaSession140, Format(Trim(Actes.CtPrestation.CellText(x, 1)), "yyyymmdd") & "0000")
+                    retour = SGD_AjouterChamp(LaSession140, Format(CDate(Trim(Actes.CtPrestation.CellText(x, 1))), "yyyyMMdd") & "0000")
                     retour = SGD_AjouterChamp(LaSession140, Actes.Ct2100.CellText(x, 1))
                     retour = SGD_AjouterChamp(LaSession140, Actes.Ct2100.CellText(x, 3))
                     retour = SGD_AjouterChamp(LaSession140, Trim(CPSACTIVE.NUMIDENT))
@@ -372,6 +372,7 @@ Partial Module SVSRT
                         If retour <> 0 Then Exit While
                         If ValeursCompartiment = "N" Then
                             ValRC = 0
+                            ValeursCompartiment = Space(30)
                             retour = SGD_LireChamp(LaSession140, 3311, x, 3, ValeursCompartiment, 30)
                             ValeursCompartiment = Trim(ParseCString(ValeursCompartiment))
 
