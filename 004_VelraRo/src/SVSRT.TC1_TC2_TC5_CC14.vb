@@ -154,7 +154,7 @@ Partial Module SVSRT
             For iL = 0 To .Ct2100.ListCount - 1
                 ' Eight date digits followed by "0000" give the 12-character form that the engine
                 ' takes for dates.
-                PrixM = Format(.CtPrestation.CellText(iL, 1), "yyyymmdd") & "0000"
+                PrixM = Format(CDate(.CtPrestation.CellText(iL, 1)), "yyyyMMdd") & "0000"
 
                 ' Rows with a value in column 1 of Ct2100 go as group 3450 with pricing and
                 ' exemption data. The other rows go as 3460 with only their code, rate and
@@ -226,6 +226,7 @@ Partial Module SVSRT
                 End If
             Next iL
         End With
+        RES = "-"
 
         Cret = SRT_AppliquerRegle_S("C-Exofacture" & vbNullChar, LaSession140)
         If Cret = 0 Then
@@ -383,7 +384,7 @@ Partial Module SVSRT
         Cret = SGD_LireChamp(LaSession140, 3117, 1, 1, Libelle1, 30)
         Libelle1 = Trim(Globales.ParseCString(Libelle1))
 
-        Libelle = Libelle1
+        CC14 = Libelle1
 
         Cret = SGD_LibererSession(LaSession140)
 
