@@ -132,6 +132,7 @@ Partial Friend Class SVVitale
             Msg104 = "calcul impossible Nir absent"
         Else
             Msg104 = "calcul impossible Nir incorrect"
+            MsgBox(Msg104, 48, "Information")
         End If
         B104 = ""
         B104 = BLOC104(idxvit) & ";"
