@@ -146,7 +146,7 @@ Partial Class frmLogin
         Me.Label2.Cursor = System.Windows.Forms.Cursors.Default
         Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label2.Location = New System.Drawing.Point(32, 56)
+        Me.Label2.Location = New System.Drawing.Point(32, 33)
         Me.Label2.Name = "Label2"
         Me.Label2.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.Label2.Size = New System.Drawing.Size(81, 17)
@@ -160,7 +160,7 @@ Partial Class frmLogin
         Me.CbUSer.Cursor = System.Windows.Forms.Cursors.Default
         Me.CbUSer.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CbUSer.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.CbUSer.Location = New System.Drawing.Point(8, 32)
+        Me.CbUSer.Location = New System.Drawing.Point(8, 4)
         Me.CbUSer.Name = "CbUSer"
         Me.CbUSer.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.CbUSer.Size = New System.Drawing.Size(193, 21)
@@ -174,7 +174,7 @@ Partial Class frmLogin
         Me.TxtPassWord.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TxtPassWord.ForeColor = System.Drawing.SystemColors.WindowText
         Me.TxtPassWord.ImeMode = System.Windows.Forms.ImeMode.Disable
-        Me.TxtPassWord.Location = New System.Drawing.Point(120, 56)
+        Me.TxtPassWord.Location = New System.Drawing.Point(120, 30)
         Me.TxtPassWord.MaxLength = 0
         Me.TxtPassWord.Name = "TxtPassWord"
         Me.TxtPassWord.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
