@@ -7,7 +7,7 @@ Partial Module SVSRT
 
         ' NumP is 1-based, so row 0 gives "1".
         TabCCAM.NumP = Format(i + 1, "0").ToCharArray()
-        TabCCAM.DateExec = (Format(Frm.CtPrestation.CellText(i, 1), "yyyymmdd") & "0000").ToCharArray()
+        TabCCAM.DateExec = (Format(CDate(Frm.CtPrestation.CellText(i, 1)), "yyyyMMdd") & "0000").ToCharArray()
         TabCCAM.LieuExec = CType(Frm.CtCompl.CellText(i, 1), Char())
         TabCCAM.CodeActe = CType(Frm.Ct2100.CellText(i, 1), Char())
         TabCCAM.Activite = CType(Frm.Ct2100.CellText(i, 3), Char())
