@@ -358,7 +358,7 @@ Partial Public Class FormAAT
                 For k = 0 To critnode.Critere.Length - 1
                     detnode = critnode.Critere(k)
                     If detnode.DureeIndicative Is Nothing Then
-                        result = ParcoursColonnesDuree(detnode)
+                        result = result & ParcoursColonnesDuree(detnode)
                     Else
                         result = result & detnode.Text & ";"
 
@@ -390,7 +390,7 @@ Partial Public Class FormAAT
                 For k = 0 To critnode.Critere.Length - 1
                     detnode = critnode.Critere(k)
                     If detnode.DureeIndicative Is Nothing Then
-                        result = ParcoursDuree(detnode)
+                        result = result & ParcoursDuree(detnode)
                     Else
                         result = result & detnode.DureeIndicative.Duree & detnode.DureeIndicative.Unite & ";"
                     End If
@@ -432,8 +432,8 @@ Partial Public Class FormAAT
         Return result
     End Function
     ''' <summary>
-    ''' This returns the first leaf found among the grandchildren, or the result of the last
-    ''' recursion. It returns Nothing when no node is visited.
+    ''' This returns the first leaf found among the grandchildren, searching below those without a
+    ''' duration in order. It returns Nothing when none is found.
     ''' </summary>
     Public Function PositionDuree(ByVal it As TypeCritere) As TypeCritere
         Dim critnode As TypeCritere
@@ -448,6 +448,7 @@ Partial Public Class FormAAT
                     detnode = critnode.Critere(k)
                     If detnode.DureeIndicative Is Nothing Then
                         result = PositionDuree(detnode)
+                        If result IsNot Nothing Then Return result
                     Else
                         Return critnode.Critere(k)
 
@@ -517,12 +518,14 @@ Partial Public Class FormAAT
         ' Using the FileStream object, Deserialize the 
         ' RootObject object graph back 
         retour = CType(xs.Deserialize(fs), GetDureesIndicativesResponse)
+        fs.Close()
 
         For Each motif As MotifDureesIndicatives In retour.GetDureesIndicativesReturn.MotifDureesIndicatives
             If motif.Identification = TabMotif(0) Then
                 LabelDureeIndicative.Visible = True
                 LabelDureeIndicative.Tag = motif.URL
                 For Each Crit In motif.Critere
+                    Dim RowBase As Integer = dt.Rows.Count
                     For k = 0 To Crit.Critere.Length - 1
 
                         'Traitement des colonnes
@@ -533,8 +536,8 @@ Partial Public Class FormAAT
                         CbDuree.Items.Add(New ValueDescriptionPair(Crit.Critere(k).Text, Crit.Critere(k).Text))
                     Next
 
-                    ' Rows are addressed by idCrit, counted from zero for each Crit, against the
-                    ' rows added by the loop above.
+                    ' Rows are addressed by idCrit, offset by the rows of the earlier Crit, against
+                    ' the rows added by the loop above.
                     For idCrit = 0 To Crit.Critere.Length - 1
                         strValeur = ParcoursDuree(Crit.Critere(idCrit))
                         strColonne = ParcoursColonnesDuree(Crit.Critere(idCrit))
@@ -562,7 +565,7 @@ Partial Public Class FormAAT
                                     idCol = dt.Columns.Count - 1
                                 End If
                                 'Remplir la ligne
-                                dt.Rows(idCrit)((idCol)) = ValCol(PosCol)
+                                dt.Rows(RowBase + idCrit)((idCol)) = ValCol(PosCol)
                             End If
                         Next
                     Next
