@@ -60,6 +60,23 @@ Public Class EnLigneTests
     End Sub
 
     <Fact>
+    Sub ADR_UnFluxCNDASaisiSurLEcranDonneLeFichierDEchange()
+        Dim flux = Path.Combine(dossier, "cnda.xml")
+        File.WriteAllText(flux, "<ns2:Reponse xmlns:ns2=""urn:adr""><ns2:DatedelaReponse>2026-12-15</ns2:DatedelaReponse><ns2:BeneficiaireDeSoins>" &
+            "<ns2:NomUsuel>DURAND</ns2:NomUsuel><ns2:NomdeFamille>MARTIN</ns2:NomdeFamille>" &
+            "<ns2:SituationParticuliere><ns2:CodeSituationParticuliere>1</ns2:CodeSituationParticuliere><ns2:DatedeFindelaSituationParticuliere>2027-06-30</ns2:DatedeFindelaSituationParticuliere></ns2:SituationParticuliere>" &
+            String.Concat(Enumerable.Range(1, 4).Select(Function(m) "<ns2:PeriodesDroitsAMO><ns2:DatedeDebutdeDroitsAMO>2026-0" & m & "-01</ns2:DatedeDebutdeDroitsAMO></ns2:PeriodesDroitsAMO>")) &
+            "</ns2:BeneficiaireDeSoins></ns2:Reponse>")
+        poste.Quand(Of ADR_VIEW)(Sub(ecran) Poste.Controle(Of TextBox)(ecran, "txFichier").Text = flux)
+
+        Dim echange = File.ReadAllText(New TLSWrapper().DemanderADR(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1"))
+
+        Assert.Contains("104;1;DURAND;EF_ADR_002.01;", echange)
+        Assert.Contains("104;17;30/06/2027;EF_ADR_008.03;", echange)
+        Assert.Contains("105;1;01/04/2026;", echange)
+    End Sub
+
+    <Fact>
     Sub ALD_LaListeDuServiceEstRendueSansAffichage()
         Dim fichier = Path.Combine(dossier, "ald.xml")
 
@@ -92,8 +109,11 @@ Public Class EnLigneTests
     Sub AAT_LAvisEnvoyeRemplitLeCerfaEtLeCerfaSeulSeRefait()
         Dim cerfa = Path.GetFullPath("AATOUT.PDF")
         Dim jours As Decimal
+        Dim durees As String = ""
         poste.Quand(Of FormAAT)(Sub(ecran)
                                     ChoisirMotifEtDuree(ecran)
+                                    ' Two groups of criteria for this reason: the post held, then the age.
+                                    durees = String.Join(" ", CType(Poste.Controle(Of DataGridView)(ecran, "DataGridView1").DataSource, System.Data.DataTable).Rows.Cast(Of System.Data.DataRow).Select(Function(r) r("Durée").ToString()))
                                     jours = Poste.Controle(Of NumericUpDown)(ecran, "NumericUpDown1").Value
                                     Poste.Controle(Of CheckBox)(ecran, "CheckAccord").Checked = True
                                     Poste.Controle(Of Button)(ecran, "BtEnvoi").PerformClick()
@@ -102,6 +122,7 @@ Public Class EnLigneTests
         Call New TLSWrapper().DemanderAAT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0)
 
         Assert.Equal(15D, jours)
+        Assert.Equal("3j 5j 15j 21j", durees)
         Assert.Contains(poste.Messages, Function(m) m.Contains("a bien été transmis"))
         Assert.DoesNotContain(poste.Messages, Function(m) m.Contains("Exception"))
         Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(cerfa).AcroFields.Fields.Count)
@@ -115,6 +136,27 @@ Public Class EnLigneTests
         Call New TLSWrapper().DemanderAAT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0)
 
         Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(cerfa).AcroFields.Fields.Count)
+    End Sub
+
+    <Fact>
+    Sub AAT_UneProlongationCommenceeAujourdhuiPasseLaVerification()
+        ' Where a prolongation may start no later than today.
+        Dim ini = SVJob.AppPath & "\Cerfacil.ini"
+        Globales.Ecrire_Ini("AATI", "JPLUS", "0", ini)
+        poste.Quand(Of FormAAT)(Sub(ecran)
+                                    ChoisirMotifEtDuree(ecran)
+                                    Poste.Controle(Of ComboBox)(ecran, "CbTypeArret").SelectedIndex = 1
+                                    Poste.Controle(Of DateTimePicker)(ecran, "DTDEBUTARRET").Value = Date.Today.AddHours(12)
+                                    ecran.AAT_Verifier()
+                                End Sub)
+        Try
+            Call New TLSWrapper().DemanderAAT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0)
+        Finally
+            Globales.Ecrire_Ini("AATI", "JPLUS", "1", ini)
+        End Try
+
+        Assert.DoesNotContain(poste.Messages, Function(m) m.Contains("Pour une prolongation"))
+        Assert.DoesNotContain(poste.Messages, Function(m) m.Contains("Exception"))
     End Sub
 
     <Fact>
