@@ -368,7 +368,6 @@ Partial Module SVSRT
 
     Public Function CC14(ByRef PClé As String, ByRef AAAAMMJJ As String, ByRef Activite As String, ByRef Phase As String) As String
         Dim Libelle1 As String
-        Dim Libelle As Object
         Dim Cret As Integer
 
         Cret = SGD_ReserverSession(500, LaSession140)
