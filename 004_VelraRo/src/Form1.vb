@@ -666,8 +666,6 @@ Public Class Form1
             End If
         Next
 
-        fs.Close()
-
 
         DataGridView1.DataSource = DtDure
 

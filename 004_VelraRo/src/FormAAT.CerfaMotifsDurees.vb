@@ -573,7 +573,6 @@ Partial Public Class FormAAT
             End If
         Next
 
-        fs.Close()
         DataGridView1.DataSource = dt
 
     End Sub

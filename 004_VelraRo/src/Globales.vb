@@ -313,6 +313,8 @@ Module Globales
 
                     'Mem.En cours de la Font
                     stylefont = .Font.Style
+                    ' A selection of mixed fonts has no SelectionFont; On Error Resume Next then
+                    ' keeps .Font's style.
                     stylefont = .SelectionFont.Style
 
                     Select Case i

@@ -1017,7 +1017,6 @@ FinLecture:
         If Globales.MySession.CpE > 0 Then
             CPSACTIVE.CPSOk = True
             InitSesam = True
-            Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
         Else
             LReply.Text = "Identification CPS..."
             LReply.Refresh()
@@ -1046,8 +1045,8 @@ FinLecture:
             If Globales.ParseCString(Trim(CPSACTIVE.NUMIDENT)) = "" Then
                 Sql = "SELECT * FROM USERSESAM WHERE NumFacturation = '" & Left(Trim(BLOC1(3)), 9) & "';"
             End If
-            Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
         End If
+        Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
     End Function
 
     Public Function InitCPS(ByRef CodePorteur As String, ByRef LReply As System.Windows.Forms.Control) As Short
