@@ -1045,6 +1045,9 @@ FinLecture:
             If Globales.ParseCString(Trim(CPSACTIVE.NUMIDENT)) = "" Then
                 Sql = "SELECT * FROM USERSESAM WHERE NumFacturation = '" & Left(Trim(BLOC1(3)), 9) & "';"
             End If
+            ' The card is read: the session is active and the result is True (-1), as above.
+            CPSACTIVE.CPSOk = True
+            InitSesam = True
         End If
         Retour = GIEAPI.SGD_LibererSession(GIEAPI.LaSession140)
     End Function

@@ -1,4 +1,4 @@
-Imports VB = Microsoft.VisualBasic
+﻿Imports VB = Microsoft.VisualBasic
 Friend Class frmLogin
 	Inherits System.Windows.Forms.Form
 	
@@ -54,11 +54,13 @@ Friend Class frmLogin
                 If Len(txtUserName.Text) <> 4 Then
                     MsgBox("Le code porteur de la carte CPS doît comporter 4 chiffres !", MsgBoxStyle.Information, "Information")
                 Else
-                    OK = True
                     MySession.CpE = 0
                     CPSACTIVE.CPSOk = True
                     Index = InitSesam(Trim(txtUserName.Text), LReply, 0)
-                    CPSACTIVE.CPSOk = True
+                    ' 0 is a card that was not read: InitSesam has said why and cleared CPSOk, and
+                    ' the form stays open for another code.
+                    OK = (Index <> 0)
+                    If Not OK Then Exit Sub
                     Me.Hide()
                     Dim frm As New SVCPS
                     frm.ShowDialog()
