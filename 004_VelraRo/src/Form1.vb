@@ -1688,8 +1688,8 @@ Public Class Form1
     Private Sub Button25_Click(sender As Object, e As EventArgs) Handles Button25.Click
         Dim urlAdrs, urlAdrsApp, LoginName, LoginPassword As String
         Dim login_Password, JsonToken As String
-        urlAdrs = "http://api-test.dokiliko.com/partner/shaman/<PARTNER_ID>/hl7"
-        urlAdrsApp = "http://api-test.dokiliko.com/partner/shaman/<PARTNER_ID>/appointments"
+        urlAdrs = "https://api-test.dokiliko.com/partner/shaman/<PARTNER_ID>/hl7"
+        urlAdrsApp = "https://api-test.dokiliko.com/partner/shaman/<PARTNER_ID>/appointments"
         LoginName = "admin.test@mail.example"
         LoginPassword = "utilisateur.test@mail.example"
         login_Password = "<PASSWORD>"

@@ -1,16 +1,15 @@
-# Stand-in for the two appointment services Form1 calls: the MGRDV API (HTTPS: token, then events
-# filtered by date) and the DOKILIKO partner API (HTTP: appointments, login and password in
+# Stand-in for the two appointment services Form1 calls, both over HTTPS: the MGRDV API (token,
+# then events filtered by date) and the DOKILIKO partner API (appointments, login and password in
 # Base64 headers, SSO token in the query). Answers from rendezvous.json; wrong credentials or an
 # unknown token give 401.
-# Usage: rdv.py <data file> <certificate> <key> [https port] [http port]
-import base64, hashlib, json, ssl, sys, threading, uuid
+# Usage: rdv.py <data file> <certificate> <key> [https port]
+import base64, hashlib, json, ssl, sys, uuid
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
 from urllib.parse import urlsplit, parse_qs, unquote
 
 donnees = json.load(open(sys.argv[1], encoding="utf-8"))
 certificat, cle = sys.argv[2], sys.argv[3]
 port_https = int(sys.argv[4]) if len(sys.argv) > 4 else 443
-port_http = int(sys.argv[5]) if len(sys.argv) > 5 else 80
 jetons = set()
 
 def comparer(valeur, comp, reference):
@@ -69,6 +68,5 @@ securise = ThreadingHTTPServer(("127.0.0.1", port_https), Service)
 contexte = ssl.create_default_context(ssl.Purpose.CLIENT_AUTH)
 contexte.load_cert_chain(certificat, cle)
 securise.socket = contexte.wrap_socket(securise.socket, server_side=True)
-threading.Thread(target=securise.serve_forever, daemon=True).start()
-print("appointment stand-ins on https://127.0.0.1:%d and http://127.0.0.1:%d" % (port_https, port_http), flush=True)
-ThreadingHTTPServer(("127.0.0.1", port_http), Service).serve_forever()
+print("appointment stand-ins on https://127.0.0.1:%d" % port_https, flush=True)
+securise.serve_forever()

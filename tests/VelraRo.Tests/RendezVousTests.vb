@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports VelraRo
 
-''' <summary>The appointment services through their stand-ins (stubs/rdv: MGRDV in HTTPS, DOKILIKO in HTTP).</summary>
+''' <summary>The appointment services through their stand-ins (stubs/rdv, both in HTTPS).</summary>
 Public Class RendezVousTests
     Implements IDisposable
 
