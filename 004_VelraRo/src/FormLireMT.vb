@@ -846,6 +846,9 @@ Public Class FormLireMT
         Dim vitale_b As String = SVJob.Vitale_Beneficiaire
         Dim vitale_a As String = SVJob.Vitale_Assure
         Dim sep As String = ";"
+        ' Without Vitale data (no card, as Form2_Load allows) the card labels stay empty and the
+        ' typed-in tab is filled by hand.
+        If vitale_b = "" Then Exit Sub
         tabcps1 = cps1.Split(CType(sep, Char))
         tabcps2 = cps2.Split(CType(sep, Char))
         tabvitale_b = vitale_b.Split(CType(sep, Char))
@@ -1256,7 +1259,8 @@ Public Class FormLireMT
         LNomMedecin.Text = ""
         Dim novitale As Boolean
         Dim reponse As String
-        If TabControl1.SelectedTab Is TabPageVitale Then
+        ' Without Vitale data the typed-in data is read, whichever tab is shown.
+        If TabControl1.SelectedTab Is TabPageVitale And SVJob.Vitale_Beneficiaire <> "" Then
             novitale = False
         Else
             novitale = True
