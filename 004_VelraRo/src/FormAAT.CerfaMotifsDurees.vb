@@ -209,7 +209,7 @@ Partial Public Class FormAAT
                         Champ.SetField("DATE_DEBUT_SORTIES_STANDARD", DTSORTIEAUTO.Value.ToShortDateString.Replace("/", ""))
 
                     Case "NON"
-                        Champ.SetField("SORTIES_STANDARD", "OUI")
+                        Champ.SetField("SORTIES_STANDARD", "NON")
                 End Select
 
                 TypeTP = CType(CbRestrictionHoraire.SelectedItem, ValueDescriptionPair).Value
