@@ -165,11 +165,12 @@ Public Class PdfMerge
                             Dim b As Byte() = PdfReader.GetStreamBytesRaw(DirectCast(oPdfStream, PRStream))
                             If Not IsNothing(b) Then
                                 Try
-                                    Using ms As New System.IO.MemoryStream(b)
-                                        ms.Position = 0
-                                        oImage = System.Drawing.Image.FromStream(ms, False, False)
-                                        res.Add(oImage)
-                                    End Using
+                                    ' The image reads its stream for as long as it lives, so the
+                                    ' stream is left open.
+                                    Dim ms As New System.IO.MemoryStream(b)
+                                    ms.Position = 0
+                                    oImage = System.Drawing.Image.FromStream(ms, False, False)
+                                    res.Add(oImage)
 
                                 Catch ex2 As Exception
                                 End Try
