@@ -20,10 +20,37 @@ Public Class CartesTests
     Sub InitSesam_LitLePorteurEtSesSituations()
         Dim retour As Short = SVJob.InitSesam("1234", New Label, 0)
 
+        Assert.Equal(CShort(True), retour)
+        Assert.Equal(CShort(True), SVJob.CPSACTIVE.CPSOk)
         Assert.Equal("0;8;10001234567;8;22;LEGRAND;Sophie;", Globales.CPSBLOC1)
         Assert.Equal(2, SVJob.NbBloc2)
         Assert.Equal("CABINET DR LEGRAND", SVJob.BLOC2s(1, 8))
         Assert.Equal("75234567", SVJob.BLOC2s(2, 9))
+    End Sub
+
+    <Fact>
+    Sub Connexion_UnCodeFauxGardeLEcranSansOuvrirLaSession()
+        Using poste As New Poste
+            ' The code typed on the reader's keypad after the first refusal is wrong too.
+            Environment.SetEnvironmentVariable("CODE_PORTEUR_CPS", "0000")
+            Dim situations As Boolean
+            Dim connecte As Boolean = True
+            poste.Quand(Of SVCPS)(Sub(ecran) situations = True)
+            poste.Quand(Of frmLogin)(Sub(ecran)
+                                         ecran.txtUserName.Text = "9999"
+                                         ecran.cmdOK.PerformClick()
+                                         connecte = ecran.OK
+                                     End Sub)
+
+            Using connexion As New frmLogin
+                connexion.ShowDialog()
+            End Using
+
+            Assert.False(connecte)
+            Assert.False(situations)
+            Assert.Equal(0S, SVJob.CPSACTIVE.CPSOk)
+            Assert.Contains(poste.Messages, Function(m) m.Contains("Tentative n° 3"))
+        End Using
     End Sub
 
     <Fact>

@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Xml.Serialization
+Imports iTextSharp.text.pdf
 Imports VelraRo
 
 ''' <summary>The screens' online jobs against the stand-ins, with the test cards.</summary>
@@ -17,21 +18,34 @@ Public Class EnLigneTests
     <Fact>
     Sub LireMT_LeNIRSaisiAvecSaCleDonneLeMedecinDeclare()
         Dim medecin As String = ""
-        poste.Quand(Of FormLireMT)(Sub(ecran)
-                                       Dim onglets = Poste.Controle(Of TabControl)(ecran, "TabControl1")
-                                       onglets.SelectedTab = Poste.Controle(Of TabPage)(ecran, "TabPageBasePatient")
-                                       For Each champ In {"txNIR=1850575123456", "txCle=73", "txRang=1", "txRegime=01", "txCaisse=751", "txCentre=0001", "txDateNaissance=19850515"}
-                                           Poste.Controle(Of TextBox)(ecran, champ.Split("="c)(0)).Text = champ.Split("="c)(1)
-                                       Next
-                                       Poste.Controle(Of Button)(ecran, "BtLireMT").PerformClick()
-                                       medecin = Poste.Controle(Of Label)(ecran, "LNomMedecin").Text
-                                   End Sub)
+        Dim saisie = Sub(ecran As FormLireMT)
+                         Dim onglets = Poste.Controle(Of TabControl)(ecran, "TabControl1")
+                         onglets.SelectedTab = Poste.Controle(Of TabPage)(ecran, "TabPageBasePatient")
+                         For Each champ In {"txNIR=1850575123456", "txCle=73", "txRang=1", "txRegime=01", "txCaisse=751", "txCentre=0001", "txDateNaissance=19850515"}
+                             Poste.Controle(Of TextBox)(ecran, champ.Split("="c)(0)).Text = champ.Split("="c)(1)
+                         Next
+                         Poste.Controle(Of Button)(ecran, "BtLireMT").PerformClick()
+                         medecin = Poste.Controle(Of Label)(ecran, "LNomMedecin").Text
+                     End Sub
+        poste.Quand(Of FormLireMT)(saisie)
 
         Dim retour = New TLSWrapper().LireMT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0, 0)
 
         Assert.Equal("LEGRAND", medecin)
         Assert.Contains("NOM;LEGRAND;", File.ReadAllText(retour))
         Assert.Contains("CP;75011;", File.ReadAllText(retour))
+
+        ' Without a Vitale card the screen opens all the same, for the typed-in data.
+        File.Delete(Path.Combine(dossier, "vitale.txt"))
+        Call New TLSWrapper().ControlerCartesInitiales()
+        medecin = ""
+        poste.Quand(Of FormLireMT)(Sub(ecran)
+                                       Poste.Controle(Of Button)(ecran, "BtLireMT").PerformClick()
+                                       saisie(ecran)
+                                   End Sub)
+        Call New TLSWrapper().LireMT(Poste.CPS1, Poste.CPS2, "", "", "", 1, 0)
+        Assert.Contains(poste.Messages, Function(m) m.Contains("Le NIR saisi est incorrect"))
+        Assert.Equal("LEGRAND", medecin)
     End Sub
 
     <Fact>
@@ -105,6 +119,25 @@ Public Class EnLigneTests
         GetType(DataGridView).GetMethod("OnCellMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grille, {clic})
     End Sub
 
+    ''' <summary>What a field of the flattened Cerfa shows: the form drawn where the template has the field.</summary>
+    Shared Function ChampAplati(cerfa As String, champ As String) As String
+        Dim position = New PdfReader(Path.Combine(SVJob.AppPath, "Data", "S3116g.PDF")).AcroFields.GetFieldPositions(champ)
+        Dim lecteur As New PdfReader(cerfa)
+        Dim formes = lecteur.GetPageN(CInt(position(0))).GetAsDict(PdfName.Resources).GetAsDict(PdfName.Xobject)
+        Dim contenu As New PdfContentParser(New PrTokeniser(lecteur.GetPageContent(CInt(position(0)))))
+        Dim operandes As New List(Of PdfObject)
+        Dim ici As Boolean
+        While contenu.Parse(operandes).Count > 0
+            Select Case operandes.Last().ToString()
+                Case "cm"
+                    ici = CType(operandes(4), PdfNumber).FloatValue = position(1) AndAlso CType(operandes(5), PdfNumber).FloatValue = position(2)
+                Case "Do"
+                    If ici Then Return Text.Encoding.ASCII.GetString(PdfReader.GetStreamBytes(CType(PdfReader.GetPdfObject(formes.Get(CType(operandes(0), PdfName))), PrStream)))
+            End Select
+        End While
+        Return ""
+    End Function
+
     <Fact>
     Sub AAT_LAvisEnvoyeRemplitLeCerfaEtLeCerfaSeulSeRefait()
         Dim cerfa = Path.GetFullPath("AATOUT.PDF")
@@ -125,17 +158,19 @@ Public Class EnLigneTests
         Assert.Equal("3j 5j 15j 21j", durees)
         Assert.Contains(poste.Messages, Function(m) m.Contains("a bien été transmis"))
         Assert.DoesNotContain(poste.Messages, Function(m) m.Contains("Exception"))
-        Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(cerfa).AcroFields.Fields.Count)
+        Assert.Equal(0, New PdfReader(cerfa).AcroFields.Fields.Count)
 
-        ' The same file again in the same run: "Cerfa" alone on a new screen.
+        ' The same file again in the same run: "Cerfa" alone on a new screen, outings not allowed.
         File.WriteAllBytes(cerfa, {})
         poste.Quand(Of FormAAT)(Sub(ecran)
                                     ChoisirMotifEtDuree(ecran)
+                                    Poste.Controle(Of ComboBox)(ecran, "CbSortieAuto").SelectedIndex = 1
                                     Poste.Controle(Of Button)(ecran, "BtCerfa").PerformClick()
                                 End Sub)
         Call New TLSWrapper().DemanderAAT(Poste.CPS1, Poste.CPS2, Poste.ASSURE, Poste.BENEF, "1", 0)
 
-        Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(cerfa).AcroFields.Fields.Count)
+        Assert.Equal(0, New PdfReader(cerfa).AcroFields.Fields.Count)
+        Assert.Contains("(NON)", ChampAplati(cerfa, "SORTIES_STANDARD"))
     End Sub
 
     <Fact>
@@ -177,7 +212,7 @@ Public Class EnLigneTests
             Assert.True(New FileInfo(accuse).Length > 0)
 
             ecran.PDF_Remplir(Path.Combine(SVJob.AppPath, "Data", "MT.PDF"), Path.Combine(dossier, "mt.pdf"), valeurs)
-            Assert.Equal(0, New iTextSharp.text.pdf.PdfReader(Path.Combine(dossier, "mt.pdf")).AcroFields.Fields.Count)
+            Assert.Equal(0, New PdfReader(Path.Combine(dossier, "mt.pdf")).AcroFields.Fields.Count)
         Next
     End Sub
 End Class
