@@ -1,4 +1,4 @@
-﻿Imports VB = Microsoft.VisualBasic
+Imports VB = Microsoft.VisualBasic
 Friend Class frmLogin
 	Inherits System.Windows.Forms.Form
 	
